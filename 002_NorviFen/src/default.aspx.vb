@@ -1,0 +1,10 @@
+Imports System.Data.OleDb
+Public Class _default
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        
+    End Sub
+
+End Class
