@@ -62,7 +62,7 @@ Public Class ViewVoice
             End If
 
             Dim oPagedList As PagedList.PagedList(Of Data.MessageType)
-            ' Page numbers are 1-based: page 2 at 9 per page shows messages 10 to 18.
+            ' Page indexes are 0-based: page 1 at 9 per page shows messages 10 to 18.
             oPagedList = listMessages.ToPagedList(nPage, nCountPerPage)
 
             oPhone.IPPhoneMenu.Title = "Visual Viewmail"

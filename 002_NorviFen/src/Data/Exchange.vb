@@ -20,6 +20,13 @@ Public Class Exchange
         Mobile
     End Enum
 
+    ''' <summary>
+    ''' The Exchange.Version values: the index in the tool's Exchange Server Version list.
+    ''' </summary>
+    Public Enum ServiceVersion
+        Legacy = 0
+    End Enum
+
     Private m_Service As ExchangeService
     Public Property Service() As ExchangeService
         Get

@@ -119,7 +119,7 @@ Namespace Data
             ' (givenName=Jo*)(sn=*) and (|(telephoneNumber=*)). An empty name still requires the
             ' attribute to exist. The negated UserAccountControl test uses the Active Directory
             ' bitwise-AND rule to drop disabled accounts.
-            strFilter = String.Format("(&(&(objectClass=user)(objectCategory=person)(!UserAccountControl:1.2.840.113556.1.4.803:=2)(givenName={0}*)(sn={1}*))(|({2}={3})))", EscapeFilterValue(SearchFirstName), EscapeFilterValue(SearchLastName), strPageAttribute, PropertiesSearchString)
+            strFilter = String.Format("(&(&(objectClass=user)(objectCategory=person)(!(UserAccountControl:1.2.840.113556.1.4.803:=2))(givenName={0}*)(sn={1}*))(|({2}={3})))", EscapeFilterValue(SearchFirstName), EscapeFilterValue(SearchLastName), strPageAttribute, PropertiesSearchString)
 
             'Build the phone listings
             Try
@@ -186,7 +186,7 @@ Namespace Data
             ' followed by any context. The extension is escaped, so "*" or parentheses in it match
             ' literally.
             If PhoneField = "proxyAddresses" Then phoneFilterValue = "EUM:" & EscapeFilterValue(PhoneDN) & ";*" Else phoneFilterValue = EscapeFilterValue(PhoneDN)
-            filter = String.Format("(&(objectClass=user)(objectCategory=person)({0}={1})(!UserAccountControl:1.2.840.113556.1.4.803:=2))", PhoneField, phoneFilterValue)
+            filter = String.Format("(&(objectClass=user)(objectCategory=person)({0}={1})(!(UserAccountControl:1.2.840.113556.1.4.803:=2)))", PhoneField, phoneFilterValue)
 
             Try
                 With Me.Searcher

@@ -475,7 +475,7 @@ Namespace Data
         ''' </summary>
         Public Shared ReadOnly Property ExchangeWebServiceEmail() As String
             Get
-                Return GetKeyValue("Exchange.WebServiceURL")
+                Return GetKeyValue("Exchange.WebServiceEmail")
             End Get
         End Property
 
@@ -549,10 +549,12 @@ Namespace Data
                         KeyValue = webConfig.AppSettings.Settings(Key).Value.ToString.Trim()
                         ' The file is saved only when the trimmed value differs, so setting an
                         ' unchanged value never rewrites the configuration. Saving web.config
-                        ' normally restarts the ASP.NET application.
+                        ' normally restarts the ASP.NET application. The key is removed and added
+                        ' again with the new value: Mono saves a changed value without its key.
                         If KeyValue <> Value.Trim() Then
 
-                            webConfig.AppSettings.Settings(Key).Value = Value.Trim()
+                            webConfig.AppSettings.Settings.Remove(Key)
+                            webConfig.AppSettings.Settings.Add(Key, Value.Trim())
                             webConfig.Save()
                         End If
                     End If

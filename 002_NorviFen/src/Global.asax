@@ -1,0 +1,1 @@
+<%@ Application Inherits="NorviFen.Global_asax" %>

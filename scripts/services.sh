@@ -1,0 +1,294 @@
+#!/usr/bin/env bash
+# Starts and stops NorviFen's development/test services:
+#   - the Active Directory stand-in: slapd on ldap://127.0.0.1:3890/ (stubs/ad/),
+#   - the site: fastcgi-mono-server4 on tcp 127.0.0.1:9000 behind nginx on http://127.0.0.1:8080/,
+#   - the Cisco phone stand-ins: nginx on http://127.0.0.2/ and http://127.0.0.3/ serving
+#     stubs/phone/<address>/DeviceInformationX as text/xml,
+#   - the Exchange stand-in's store: stubs/Exchange/store.xml copied to .run/exchange-store.xml
+#     with @TODAY@ replaced by today's date (the site finds it through EWS_STORE).
+#
+# Usage:
+#   bash scripts/services.sh start [SITE_ROOT]   SITE_ROOT defaults to 002_NorviFen/src;
+#                                                a relative SITE_ROOT is taken from the repo root.
+#   bash scripts/services.sh stop
+#   bash scripts/services.sh status
+#
+# Everything the services write (config, pid files, logs, the LDAP database, the event log
+# folder) goes to .run/ at the repo root. Binding 127.0.0.2:80 and 127.0.0.3:80 needs root
+# (or a lowered net.ipv4.ip_unprivileged_port_start). No prompts; stdin is not read.
+
+set -eu
+
+REPO="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
+RUN="$REPO/.run"
+AD_DIR="$REPO/stubs/ad"
+PHONE_DIR="$REPO/stubs/phone"
+EXCHANGE_SRC="$REPO/stubs/Exchange/store.xml"
+EXCHANGE_STORE="$RUN/exchange-store.xml"
+EVENTLOG_DIR="$RUN/eventlog"
+
+LDAP_HOST=127.0.0.1
+LDAP_PORT=3890
+LDAP_URL="ldap://$LDAP_HOST:$LDAP_PORT/"
+LDAP_BASE="dc=example,dc=com"
+FCGI_HOST=127.0.0.1
+FCGI_PORT=9000
+SITE_HOST=127.0.0.1
+SITE_PORT=8080
+PHONES="127.0.0.2 127.0.0.3"
+
+SLAPD_PID="$RUN/slapd.pid"
+FCGI_PID="$RUN/fastcgi-mono-server4.pid"
+NGINX_PID="$RUN/nginx.pid"
+
+cd "$REPO"
+
+log() { printf '%s\n' "services: $*"; }
+die() { printf '%s\n' "services: ERROR: $*" >&2; exit 1; }
+
+# --- process helpers ------------------------------------------------------------------------
+
+# pid_running PID NAME: true when PID is alive and its command line mentions NAME (guards against
+# a stale pid file whose number now belongs to some other process).
+pid_running() {
+    local pid="$1" name="$2"
+    [ -n "$pid" ] && [ -d "/proc/$pid" ] || return 1
+    tr '\0' ' ' <"/proc/$pid/cmdline" 2>/dev/null | grep -q -- "$name"
+}
+
+# stop_pidfile FILE NAME [SIGNAL]: stops the process recorded in FILE (and its children), waits
+# for it, escalates to KILL after 10 s, removes FILE. Quiet; missing/stale files are fine.
+stop_pidfile() {
+    local file="$1" name="$2" sig="${3:-TERM}" pid i child
+    [ -f "$file" ] || return 0
+    pid="$(tr -dc '0-9' <"$file" 2>/dev/null || true)"
+    if pid_running "$pid" "$name"; then
+        # Children first collected, so they can be stopped too if the parent leaves them behind.
+        local children
+        children="$(ps -o pid= --ppid "$pid" 2>/dev/null | tr -s ' \n' ' ' || true)"
+        kill "-$sig" "$pid" 2>/dev/null || true
+        for i in $(seq 1 100); do
+            pid_running "$pid" "$name" || break
+            sleep 0.1
+        done
+        if pid_running "$pid" "$name"; then
+            kill -KILL "$pid" 2>/dev/null || true
+            sleep 0.2
+        fi
+        for child in $children; do
+            [ -d "/proc/$child" ] && kill -KILL "$child" 2>/dev/null || true
+        done
+    fi
+    rm -f "$file"
+}
+
+# port_open HOST PORT: true when something accepts TCP connections there.
+port_open() {
+    (exec 3<>"/dev/tcp/$1/$2") 2>/dev/null
+}
+
+# wait_for SECONDS DESCRIPTION COMMAND...: polls COMMAND every 0.25 s.
+wait_for() {
+    local secs="$1" what="$2" i
+    shift 2
+    for i in $(seq 1 $((secs * 4))); do
+        if "$@" >/dev/null 2>&1; then return 0; fi
+        sleep 0.25
+    done
+    die "$what did not come up within ${secs}s (logs in .run/)"
+}
+
+ldap_answers() {
+    ldapsearch -x -LLL -H "$LDAP_URL" -b "$LDAP_BASE" -s base dn
+}
+
+phone_answers() {
+    curl -fsS --max-time 2 -o /dev/null "http://$1/DeviceInformationX"
+}
+
+# --- stop -----------------------------------------------------------------------------------
+
+do_stop() {
+    [ -d "$RUN" ] || return 0
+    # nginx: QUIT is the graceful shutdown; stop_pidfile escalates if needed. The workers are
+    # nginx's children and exit with the master.
+    stop_pidfile "$NGINX_PID" nginx QUIT
+    # fastcgi-mono-server4 execs mono, so the pid is the mono process itself.
+    stop_pidfile "$FCGI_PID" fastcgi-mono-server4 TERM
+    stop_pidfile "$SLAPD_PID" slapd TERM
+}
+
+# --- start ----------------------------------------------------------------------------------
+
+write_nginx_conf() {
+    local site_root="$1" conf="$RUN/nginx/nginx.conf" user_line="" listen_phones="" ip
+    mkdir -p "$RUN/nginx/logs" "$RUN/nginx/tmp"
+    # As root, workers keep root's identity so they can read the repo wherever it is checked out.
+    if [ "$(id -u)" = 0 ]; then user_line="user root root;"; fi
+    for ip in $PHONES; do listen_phones="$listen_phones        listen $ip:80;"$'\n'; done
+    cat >"$conf" <<EOF
+# Generated by scripts/services.sh; do not edit (rewritten on every start).
+$user_line
+worker_processes 1;
+daemon on;
+pid $NGINX_PID;
+error_log $RUN/nginx/logs/error.log warn;
+
+events {
+    worker_connections 128;
+}
+
+http {
+    access_log $RUN/nginx/logs/access.log;
+    client_body_temp_path $RUN/nginx/tmp/client_body;
+    fastcgi_temp_path     $RUN/nginx/tmp/fastcgi;
+    proxy_temp_path       $RUN/nginx/tmp/proxy;
+    uwsgi_temp_path       $RUN/nginx/tmp/uwsgi;
+    scgi_temp_path        $RUN/nginx/tmp/scgi;
+    sendfile on;
+    server_tokens off;
+
+    # The NorviFen site (IIS's replacement): every request goes to fastcgi-mono-server4.
+    server {
+        listen $SITE_HOST:$SITE_PORT;
+        server_name _;
+        root $site_root;
+        client_max_body_size 20m;
+
+        location / {
+            include /etc/nginx/fastcgi_params;
+            # IIS gives the request path in PATH_INFO; the pages build their links from it.
+            fastcgi_param PATH_INFO       \$fastcgi_script_name;
+            fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
+            # IIS gives the host name the client asked for in SERVER_NAME (Global.asax builds the
+            # session's "serverurl" from SERVER_NAME and SERVER_PORT); fastcgi_params would give
+            # this server block's name instead.
+            fastcgi_param SERVER_NAME     \$host;
+            fastcgi_pass $FCGI_HOST:$FCGI_PORT;
+        }
+    }
+
+    # Cisco IP phone stand-ins: each loopback address serves stubs/phone/<address>/.
+    server {
+$listen_phones        server_name _;
+        root $PHONE_DIR/\$server_addr;
+
+        location / {
+            types { }
+            default_type text/xml;
+        }
+    }
+}
+EOF
+    printf '%s\n' "$conf"
+}
+
+do_start() {
+    local site_arg="${1:-002_NorviFen/src}" site_root
+    case "$site_arg" in
+        /*) site_root="$site_arg" ;;
+        *)  site_root="$REPO/$site_arg" ;;
+    esac
+    [ -d "$site_root" ] || die "site root not found: $site_root"
+    site_root="$(cd "$site_root" && pwd)"
+
+    export PATH="$PATH:/usr/sbin:/sbin"
+    local cmd
+    for cmd in slapd slapadd ldapsearch fastcgi-mono-server4 nginx curl setsid; do
+        command -v "$cmd" >/dev/null 2>&1 || die "$cmd not installed"
+    done
+
+    # Whatever a previous start left running goes first.
+    do_stop
+
+    local hp
+    for hp in "$LDAP_HOST:$LDAP_PORT" "$FCGI_HOST:$FCGI_PORT" "$SITE_HOST:$SITE_PORT" \
+              $(for ip in $PHONES; do printf '%s:80 ' "$ip"; done); do
+        if port_open "${hp%:*}" "${hp##*:}"; then
+            die "$hp is already in use by a process not started from .run/ (stop it first)"
+        fi
+    done
+
+    # From here on, a failed start stops whatever it had started.
+    trap 'rc=$?; if [ "$rc" -ne 0 ]; then log "start failed; stopping what was started"; do_stop; fi' EXIT
+
+    mkdir -p "$RUN" "$EVENTLOG_DIR"
+
+    # --- directory (Active Directory stand-in) ---
+    sed -e "s|@AD_DIR@|$AD_DIR|g" -e "s|@RUN_DIR@|$RUN|g" \
+        "$AD_DIR/slapd.conf.template" >"$RUN/slapd.conf"
+    rm -rf "$RUN/ldap-db"
+    mkdir -p "$RUN/ldap-db"
+    slapadd -f "$RUN/slapd.conf" -l "$AD_DIR/seed.ldif" >"$RUN/slapadd.log" 2>&1 \
+        || { cat "$RUN/slapadd.log" >&2; die "slapadd failed"; }
+    slapd -f "$RUN/slapd.conf" -h "$LDAP_URL" </dev/null >>"$RUN/slapd.log" 2>&1 \
+        || { cat "$RUN/slapd.log" >&2; die "slapd failed to start"; }
+
+    # --- Exchange stand-in's store ---
+    if [ -f "$EXCHANGE_SRC" ]; then
+        sed "s/@TODAY@/$(date +%F)/g" "$EXCHANGE_SRC" >"$EXCHANGE_STORE"
+    else
+        rm -f "$EXCHANGE_STORE"
+        log "note: stubs/Exchange/store.xml not found; .run/exchange-store.xml not written"
+    fi
+
+    # --- site: fastcgi-mono-server4 ---
+    # setsid: own session, so it outlives this script and a closing terminal. fastcgi-mono-server4
+    # is a shell wrapper that execs mono, so $! is the mono process.
+    MONO_IOMAP=all \
+    MONO_EVENTLOG_TYPE="local:$EVENTLOG_DIR" \
+    EWS_STORE="$EXCHANGE_STORE" \
+        setsid fastcgi-mono-server4 "/applications=/:$site_root/" \
+            "/socket=tcp:$FCGI_HOST:$FCGI_PORT" /printlog /loglevels=Notice,Error \
+            </dev/null >"$RUN/fastcgi-mono-server4.log" 2>&1 &
+    echo $! >"$FCGI_PID"
+
+    # --- nginx: site front end and phone stand-ins ---
+    local conf
+    conf="$(write_nginx_conf "$site_root")"
+    nginx -q -t -c "$conf" -p "$RUN/nginx/" -e "$RUN/nginx/logs/error.log" \
+        || die "nginx configuration test failed ($conf)"
+    nginx -c "$conf" -p "$RUN/nginx/" -e "$RUN/nginx/logs/error.log" </dev/null \
+        || { cat "$RUN/nginx/logs/error.log" >&2 2>/dev/null; die "nginx failed to start"; }
+
+    # --- wait until everything answers ---
+    wait_for 20 "slapd ($LDAP_URL)" ldap_answers
+    local ip
+    for ip in $PHONES; do
+        wait_for 10 "phone stand-in http://$ip/" phone_answers "$ip"
+    done
+    wait_for 10 "site front end ($SITE_HOST:$SITE_PORT)" port_open "$SITE_HOST" "$SITE_PORT"
+    wait_for 30 "fastcgi-mono-server4 ($FCGI_HOST:$FCGI_PORT)" port_open "$FCGI_HOST" "$FCGI_PORT"
+    pid_running "$(cat "$FCGI_PID")" fastcgi-mono-server4 \
+        || { cat "$RUN/fastcgi-mono-server4.log" >&2; die "fastcgi-mono-server4 exited"; }
+
+    trap - EXIT
+    cat <<EOF
+services: started
+  directory (AD stand-in)  $LDAP_URL  base $LDAP_BASE  (anonymous read;
+                           bind cn=svc-norvifen,ou=people,$LDAP_BASE / Secret123!)
+  site                     http://$SITE_HOST:$SITE_PORT/  -> fastcgi $FCGI_HOST:$FCGI_PORT
+                           site root $site_root
+  phone stand-ins          $(for ip in $PHONES; do printf 'http://%s/DeviceInformationX ' "$ip"; done)
+                           (send requests "from a phone" with: curl --interface 127.0.0.2 ...)
+  Exchange store           $([ -f "$EXCHANGE_STORE" ] && echo "$EXCHANGE_STORE (EWS_STORE)" || echo "not written")
+  event log folder         $EVENTLOG_DIR (MONO_EVENTLOG_TYPE)
+  logs                     $RUN/fastcgi-mono-server4.log, $RUN/nginx/logs/, $RUN/slapd.log
+  stop with                bash scripts/services.sh stop
+EOF
+}
+
+do_status() {
+    local rc=0
+    pid_running "$(cat "$SLAPD_PID" 2>/dev/null || true)" slapd && echo "slapd: running" || { echo "slapd: stopped"; rc=1; }
+    pid_running "$(cat "$FCGI_PID" 2>/dev/null || true)" fastcgi-mono-server4 && echo "fastcgi-mono-server4: running" || { echo "fastcgi-mono-server4: stopped"; rc=1; }
+    pid_running "$(cat "$NGINX_PID" 2>/dev/null || true)" nginx && echo "nginx: running" || { echo "nginx: stopped"; rc=1; }
+    return $rc
+}
+
+case "${1:-}" in
+    start)  shift; do_start "$@" ;;
+    stop)   do_stop ;;
+    status) do_status ;;
+    *)      printf 'usage: bash scripts/services.sh start [SITE_ROOT] | stop | status\n' >&2; exit 2 ;;
+esac
