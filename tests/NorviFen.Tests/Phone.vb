@@ -32,7 +32,7 @@ Public Class Phone
         End Property
         Public ReadOnly Property Xml() As XElement
             Get
-                Return XElement.Parse(Text)
+                Return XElement.Parse(Text.TrimStart(ChrW(&HFEFF)))
             End Get
         End Property
     End Class
@@ -42,6 +42,7 @@ Public Class Phone
         Request.CookieContainer = m_Cookies
         Request.KeepAlive = False
         Request.ConnectionGroupName = m_Address
+        Request.UserAgent = "Allegro-Software-WebClient/4.34"
         Request.Headers.Add("X-CiscoIPPhoneModelName", "CP-7961G")
         Request.Headers.Add("X-CiscoIPPhoneDisplay", "298,168,2,G")
         Request.ServicePoint.BindIPEndPointDelegate = Function(sp, remote, retry) New IPEndPoint(IPAddress.Parse(m_Address), 0)
@@ -84,13 +85,24 @@ Public Module Site
         Try
             Dim Config As XDocument = XDocument.Parse(Saved)
             For i As Integer = 0 To KeyValues.Length - 1 Step 2
-                Config.Descendants("add").Single(Function(a) a.@key = KeyValues(i)).@value = KeyValues(i + 1)
+                Dim Key As String = KeyValues(i)
+                Config.Descendants("add").Single(Function(a) a.@key = Key).@value = KeyValues(i + 1)
             Next
             Config.Save(ConfigFile)
+            Restarted()
             Action()
         Finally
             File.WriteAllText(ConfigFile, Saved)
+            Restarted()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A changed web.config restarts the site; a request in the middle of that waits for nginx's
+    ''' time-out, so the tests give the restart its time.
+    ''' </summary>
+    Private Sub Restarted()
+        Threading.Thread.Sleep(2000)
     End Sub
 
     ''' <summary>

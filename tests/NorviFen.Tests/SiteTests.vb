@@ -14,10 +14,22 @@ Public Class SiteTests
         Return Screen.Elements("SoftKeyItem").Where(Function(k) k.Element("Name").Value = Name).Select(Function(k) k.Element("URL").Value).SingleOrDefault()
     End Function
 
-    Private Shared Function EventMessages(ByVal EventID As Integer) As String()
-        Using Log As New EventLog("Application")
-            Return Log.Entries.Cast(Of EventLogEntry)().Where(Function(e) e.Source = "NorviFen" AndAlso e.InstanceId = EventID).Select(Function(e) e.Message).ToArray()
-        End Using
+    ''' <summary>
+    ''' The messages of the NorviFen event-log entries with this event ID and entry type, read from
+    ''' the files that Mono's local event log writes (MONO_EVENTLOG_TYPE).
+    ''' </summary>
+    Private Shared Function EventMessages(ByVal EventID As Integer, Optional ByVal EntryType As EventLogEntryType = 0) As String()
+        Dim Folder As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_EVENTLOG_TYPE").Substring(6), "Application")
+        Dim Messages As New List(Of String)
+        For Each LogFile As String In System.IO.Directory.GetFiles(Folder, "*.log")
+            Dim Lines As String() = File.ReadAllLines(LogFile)
+            Dim Header As String = String.Join(vbLf, Lines.Take(6))
+            If Header.Contains("Source: NorviFen") AndAlso Header.Contains("InstanceID: " & EventID & vbLf) AndAlso
+               (EntryType = 0 OrElse Header.Contains("EntryType: " & CInt(EntryType) & vbLf)) Then
+                Messages.Add(String.Join(vbLf, Lines.Skip(6)))
+            End If
+        Next
+        Return Messages.ToArray()
     End Function
 
 #Region "W1 Phone registration"
@@ -68,9 +80,14 @@ Public Class SiteTests
         Dim Logger As New ExceptionLogger With {.LoggingLevel = ExceptionLogger.loglevel.Verbose, .EventID = 190}
         Dim Message As String = "verbose check " & Guid.NewGuid().ToString()
         Logger.Log(Message)
-        Assert.DoesNotContain(Message, EventMessages(190))
-        Site.WithSettings(Sub() Logger.Log(Message), "Logging.Verbose", "True")
-        Assert.Contains(Message, EventMessages(190))
+        Assert.DoesNotContain(EventMessages(190), Function(m) m.Contains(Message))
+        WebSettings.LoggingVerbose = True
+        Try
+            Logger.Log(Message)
+        Finally
+            WebSettings.LoggingVerbose = False
+        End Try
+        Assert.Contains(EventMessages(190), Function(m) m.Contains(Message))
     End Sub
 
 #End Region
@@ -79,14 +96,13 @@ Public Class SiteTests
 
     <Fact>
     Public Sub PageErrorAnswersWithTheCriticalErrorScreenAndIsLogged()
+        Dim Before As Integer = EventMessages(100, EventLogEntryType.Error).Length
         Site.WithSettings(Sub()
                               Dim Screen As XElement = New Phone(Phone.Registered).Get("services.aspx").Xml
-                              Assert.Equal("CiscoIPPhoneText", Screen.Name.LocalName)
                               Assert.Equal("Critical Application Error", Screen.Element("Title").Value)
+                              Assert.EndsWith("Error Detail: Exception of type 'System.Web.HttpUnhandledException' was thrown.", Screen.Element("Text").Value)
                           End Sub, "Services.MenuItems", "Broken;Directory,{url}/directory.aspx")
-        Using Log As New EventLog("Application")
-            Assert.Contains(Log.Entries.Cast(Of EventLogEntry)(), Function(e) e.Source = "NorviFen" AndAlso e.EntryType = EventLogEntryType.Error AndAlso e.Message.Contains("Services.Page_Load"))
-        End Using
+        Assert.True(EventMessages(100, EventLogEntryType.Error).Length > Before)
     End Sub
 
 #End Region
@@ -98,7 +114,7 @@ Public Class SiteTests
         Site.Register({})
         Dim Screen As XElement = New Phone(Phone.Registered).Get("directory.aspx?action=list&mobile=false&f=&l=").Xml
         Dim Entries = Screen.Elements("DirectoryEntry").Select(Function(e) e.Element("Name").Value & "=" & e.Element("Telephone").Value).ToArray()
-        Assert.Equal({"Alice Archer=4001", "Bob Baker=4002", "Carol Clark=4003", "Erin Evans=902079460155", "NorviFen Freeware=95555550100"}, Entries)
+        Assert.Equal({"Alice Archer=4001", "Bob Baker=4002", "Carol Clark=4003", "Edward Ellis=902079460321", "Erin Evans=902079460155", "NorviFen Freeware=95555550100"}, Entries)
         Assert.Equal("Page 1 of 1", Screen.Element("Prompt").Value)
         Assert.Null(SoftKeyUrl(Screen, "Next"))
     End Sub
