@@ -134,7 +134,7 @@ Public Class frmMgmtTool
         nudExtLength.Value = WebSettings.PhoneExtensionLength
 
         If WebSettings.PhoneCountryCode IsNot Nothing Then
-            txtCCode.Text = String.Join(";", WebSettings.PhoneCountryCode)
+            txtCCode.Text = String.Join(";", CType(WebSettings.PhoneCountryCode, String()))
         End If
 
         ' The selected index itself is the stored value, and SaveAllSettings writes SelectedIndex
@@ -375,7 +375,7 @@ Public Class frmMgmtTool
         ' Rewrites the box from the stored array so it shows the normalised form, for example "44"
         ' becomes "44;0".
         If WebSettings.PhoneCountryCode IsNot Nothing Then
-            txtCCode.Text = String.Join(";", WebSettings.PhoneCountryCode)
+            txtCCode.Text = String.Join(";", CType(WebSettings.PhoneCountryCode, String()))
         End If
 
         WebSettings.PhoneExtensionLength = nudExtLength.Value

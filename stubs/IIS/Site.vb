@@ -17,11 +17,14 @@ Public Class SiteCollection
         End Get
     End Property
 
-    ''' <summary>Adds a stopped site with one binding and a root application and directory.</summary>
+    ''' <summary>
+    ''' Adds a site with one binding and a root application and directory. IIS starts a new site by
+    ''' itself, so it is recorded as started.
+    ''' </summary>
     Public Function Add(name As String, bindingProtocol As String, bindingInformation As String, physicalPath As String) As Site
         If Item(name) IsNot Nothing Then Throw New ArgumentException("A site named '" & name & "' already exists.", "name")
         Dim element As XElement =
-            <site name=<%= name %> state=<%= ObjectState.Stopped.ToString() %>>
+            <site name=<%= name %> state=<%= ObjectState.Started.ToString() %>>
                 <application path="/">
                     <virtualDirectory path="/" physicalPath=<%= physicalPath %>/>
                 </application>
