@@ -165,6 +165,14 @@ Public Class SiteTests
         Site.WithSettings(Sub() Assert.Equal("Exchange 2010 Required", New Phone(Phone.Registered).Get("viewvoice.aspx?action=list").Xml.Element("Title").Value), "Exchange.Version", "0")
     End Sub
 
+    <Fact>
+    Public Sub AutodiscoverIsAskedForTheWebServiceEmailWithoutAUrl()
+        Site.Register({})
+        Site.WithSettings(Sub() Call New Phone(Phone.Registered).Get("viewvoice.aspx?action=list"),
+                          "Exchange.WebServiceURL", "", "Exchange.WebServiceEmail", "ews@example.com")
+        Assert.Contains(EventMessages(100, EventLogEntryType.Error), Function(m) m.StartsWith("The Autodiscover service couldn't be located for ews@example.com."))
+    End Sub
+
 #End Region
 
 #Region "W6 Room screen, W7 Room image"
