@@ -69,7 +69,10 @@ Public Module Site
 
     Public ReadOnly Root As String = Path.GetFullPath(Environment.GetEnvironmentVariable("NORVIFEN_SITE")) & Path.DirectorySeparatorChar
 
-    Sub New()
+    ''' <summary>
+    ''' Points this process's web configuration at the site, as the tool's start does.
+    ''' </summary>
+    Public Sub Open()
         AppDomain.CurrentDomain.SetData(".appPath", Root)
         AppDomain.CurrentDomain.SetData(".appVPath", "/")
         AppDomain.CurrentDomain.SetData(".:!MonoAspNetHostedApp!:.", "yes")

@@ -6,6 +6,10 @@ Imports NorviFen.Data
 ''' </summary>
 Public Class SiteTests
 
+    Public Sub New()
+        Site.Open()
+    End Sub
+
     Private Shared Function Names(ByVal Screen As XElement, ByVal Item As String) As String()
         Return Screen.Elements(Item).Select(Function(e) e.Element("Name").Value).ToArray()
     End Function

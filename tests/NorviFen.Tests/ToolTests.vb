@@ -10,6 +10,10 @@ Imports NorviFen.WebServices
 ''' </summary>
 Public Class ToolTests
 
+    Public Sub New()
+        Site.Open()
+    End Sub
+
     Private Const ServiceAccount As String = "cn=svc-norvifen,ou=people,dc=example,dc=com"
 
     ''' <summary>
@@ -100,9 +104,25 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Public Sub AccountCheckAcceptsOnlyTheRightPassword()
-        Assert.True(New LDAP().ValidateADLogin(ServiceAccount, "Secret123!"))
-        Assert.False(New LDAP().ValidateADLogin(ServiceAccount, "wrong"))
+    Public Sub AccountCheckRejectsAWrongPasswordAgainstTheDirectory()
+        ' Leaving the confirm box is what starts the check; Xvfb has no window manager to move the
+        ' focus, so the Leave event is raised as the control raises it.
+        Dim RaiseLeave As Reflection.MethodInfo = GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using Tool As frmMgmtTool = OpenTool()
+            Tool.txtLoginName.Text = ServiceAccount
+            For Each Password As String In {"Secret123!", "wrong"}
+                Tool.txtPassword.Text = Password
+                Tool.txtRePassword.Text = Password
+                Dim Caption As String = Answering(DialogResult.OK, Sub() RaiseLeave.Invoke(Tool.txtRePassword, {EventArgs.Empty}))
+                If Password = "wrong" Then
+                    Assert.Equal("Invalid user account or password", Caption)
+                    Assert.Equal(String.Empty, Tool.txtPassword.Text)
+                Else
+                    Assert.Null(Caption)
+                    Assert.Equal(Password, Tool.txtPassword.Text)
+                End If
+            Next
+        End Using
     End Sub
 
 #End Region
