@@ -18,5 +18,6 @@ trap 'bash scripts/services.sh stop' EXIT
 bash scripts/services.sh start "$SITE"
 
 export NORVIFEN_SITE="$SITE" EWS_STORE="$REPO/.run/exchange-store.xml" MONO_IOMAP=all \
-       MONO_EVENTLOG_TYPE="local:$REPO/.run/eventlog" APPHOST_CONFIG="$REPO/.run/test-applicationHost.config"
+       MONO_EVENTLOG_TYPE="local:$REPO/.run/eventlog" APPHOST_CONFIG="$REPO/.run/test-applicationHost.config" \
+       PATH="$REPO/stubs/host:$PATH"
 xvfb-run -a dotnet test tests/NorviFen.Tests/NorviFen.Tests.vbproj --no-build "$@"

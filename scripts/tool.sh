@@ -4,6 +4,6 @@
 set -eu
 REPO="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 mkdir -p "$REPO/.run/eventlog"
-export MONO_IOMAP=all MONO_EVENTLOG_TYPE="local:$REPO/.run/eventlog"
+export MONO_IOMAP=all MONO_EVENTLOG_TYPE="local:$REPO/.run/eventlog" PATH="$REPO/stubs/host:$PATH"
 TOOL="$REPO/002_NorviFen/src/bin/NorviFenMgmtTool.exe"
 if [ -n "${DISPLAY:-}" ]; then exec mono "$TOOL"; else exec xvfb-run -a mono "$TOOL"; fi

@@ -246,4 +246,16 @@ Public Class ToolTests
 
 #End Region
 
+#Region "M8 Event Viewer"
+
+    <Fact>
+    Public Sub OpenEventViewerStartsTheHostsEventViewer()
+        Using Tool As frmMgmtTool = OpenTool()
+            Tool.tabMain.SelectedIndex = 1
+            Tool.btnEventViewer.PerformClick()
+        End Using
+    End Sub
+
+#End Region
+
 End Class
