@@ -163,6 +163,17 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub PlayWithoutAnExtensionGivesTheErrorPrompt()
+        ' no phone answers on this address, so the session has no extension; the name comes from
+        ' the query and is registered in the tool
+        Site.Register({}, "DESKPHONE", "alice@example.com")
+        Dim Caller As New Phone("127.0.0.4")
+        Dim List As XElement = Caller.Get("viewvoice.aspx?action=list&name=DESKPHONE").Xml
+        Dim Details As String = New Uri(List.Elements("MenuItem").First().Element("URL").Value).PathAndQuery.TrimStart("/"c)
+        Assert.Equal("Error Calling Extension", Caller.Get(Details & "&msgopt=playon").Xml.Element("Prompt").Value)
+    End Sub
+
+    <Fact>
     Public Sub VoicemailIsRefusedWithExchangeDisabledOrLegacy()
         Site.Register({})
         Site.WithSettings(Sub() Assert.Equal("Exchange Disabled", New Phone(Phone.Registered).Get("viewvoice.aspx?action=list").Xml.Element("Title").Value), "Exchange.Disabled", "True")
