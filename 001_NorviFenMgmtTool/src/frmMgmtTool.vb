@@ -184,7 +184,6 @@ Public Class frmMgmtTool
                     Case Else
                         btnRoomCopyLink.Enabled = False
                         btnRoomRemove.Enabled = False
-                        grpRooms.Focus()
                 End Select
             Case Else
                 btnRoomRemove.Enabled = False
@@ -234,7 +233,6 @@ Public Class frmMgmtTool
                         btnDeviceRemove.Enabled = True
                     Case Else
                         btnDeviceRemove.Enabled = False
-                        grpDevices.Focus()
                 End Select
             Case Else
                 btnDeviceRemove.Enabled = False

@@ -53,9 +53,10 @@ Public Class Utilities
 
     ''' <summary>
     ''' A number the phone can dial, by the Settings tab's values. What matches Phone.RegexPattern
-    ''' is removed; a leading Phone.CountryCode code is replaced by its pair, so with "44;0"
-    ''' "+44 20 7946 0018" gives "02079460018"; Phone.AccessCode goes in front of a number longer
-    ''' than Phone.ExtensionLength. Empty stays empty.
+    ''' is removed. In a number longer than Phone.ExtensionLength a leading Phone.CountryCode code
+    ''' is replaced by its pair, so with "44;0" "+44 20 7946 0018" gives "02079460018", while the
+    ''' extension 4401 stays 4401; Phone.AccessCode goes in front of a number still longer than
+    ''' Phone.ExtensionLength. Empty stays empty.
     ''' </summary>
     Public Shared Function ValidatePhone(ByVal PhoneNumber As String) As String
         If String.IsNullOrEmpty(PhoneNumber) Then Return String.Empty
@@ -63,7 +64,7 @@ Public Class Utilities
         Dim Number As String = Regex.Replace(PhoneNumber, WebSettings.PhoneRegexPattern, String.Empty)
         Dim CountryCode As Array = WebSettings.PhoneCountryCode
 
-        If CountryCode IsNot Nothing AndAlso Number.StartsWith(CountryCode(0)) Then
+        If CountryCode IsNot Nothing AndAlso Number.Length > WebSettings.PhoneExtensionLength AndAlso Number.StartsWith(CountryCode(0)) Then
             Number = If(CountryCode.Length > 1, CountryCode(1), String.Empty) & Number.Substring(CountryCode(0).Length)
         End If
 

@@ -24,26 +24,20 @@ Namespace Microsoft.Exchange.WebServices.Data
     End Enum
 
     Public Enum ContainmentMode
-        FullString
         Prefixed
         Substring
     End Enum
 
     Public Enum ComparisonMode
-        Exact
         IgnoreCase
     End Enum
 
     Public Enum SortDirection
         Ascending
-        Descending
     End Enum
 
-    ''' <summary>The store holds no soft-deleted or associated items: only Shallow finds any.</summary>
     Public Enum ItemTraversal
         Shallow
-        SoftDeleted
-        Associated
     End Enum
 
     Public Enum BasePropertySet
@@ -52,13 +46,10 @@ Namespace Microsoft.Exchange.WebServices.Data
     End Enum
 
     Public Enum BodyType
-        HTML
         Text
     End Enum
 
     Public Enum DeleteMode
-        HardDelete
-        SoftDelete
         MoveToDeletedItems
     End Enum
 
@@ -90,14 +81,9 @@ Namespace Microsoft.Exchange.WebServices.Data
 
     Public Enum ResolveNameSearchLocation
         DirectoryOnly
-        DirectoryThenContacts
-        ContactsOnly
-        ContactsThenDirectory
     End Enum
 
     Public Enum ConnectingIdType
-        PrincipalName
-        SID
         SmtpAddress
     End Enum
 

@@ -1,7 +1,6 @@
 ' Stand-in for the EWS Managed API (Microsoft.Exchange.WebServices.Data) over a mailbox store file,
 ' used because NuGet here does not serve that package and there is no Exchange server.
 ' Items read from the store: mail items, contacts and appointments.
-Imports System.Net
 Imports System.Xml
 
 Namespace Microsoft.Exchange.WebServices.Data
@@ -20,12 +19,10 @@ Namespace Microsoft.Exchange.WebServices.Data
     End Class
 
     Public Class MessageBody
-        Friend Sub New(ByVal type As BodyType, ByVal text As String)
-            BodyType = type
+        Friend Sub New(ByVal text As String)
             Me.Text = text
         End Sub
 
-        Public ReadOnly Property BodyType As BodyType
         Public ReadOnly Property Text As String
     End Class
 
@@ -41,14 +38,13 @@ Namespace Microsoft.Exchange.WebServices.Data
         Private ReadOnly m_Values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly m_Loaded As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Private m_AllLoaded As Boolean
-        Private m_BodyType As BodyType = BodyType.Text
         Private m_Service As ExchangeService
         Private m_Id As ItemId
 
         Friend Sub New()
         End Sub
 
-        ''' <summary>Finds the item by its id in the caller's mailbox (any mailbox without impersonation).</summary>
+        ''' <summary>Finds the item by its id in the impersonated user's mailbox.</summary>
         Public Shared Function Bind(ByVal service As ExchangeService, ByVal id As ItemId) As Item
             service.RequireUrl("Bind")
             Return FromElement(service, service.ItemElement(MailboxStore.Read(), id), Nothing)
@@ -60,17 +56,12 @@ Namespace Microsoft.Exchange.WebServices.Data
             Apply(propertySet)
         End Sub
 
-        ''' <summary>MoveToDeletedItems moves the item to DeletedItems; the other modes remove it.</summary>
+        ''' <summary>Moves the item to DeletedItems (MoveToDeletedItems is the only mode).</summary>
         Public Sub Delete(ByVal mode As DeleteMode)
             m_Service.RequireUrl("Delete")
             SyncLock MailboxStore.Gate
                 Dim tStore As XDocument = MailboxStore.Read()
-                Dim tElement As XElement = m_Service.ItemElement(tStore, m_Id)
-                If mode = DeleteMode.MoveToDeletedItems Then
-                    tElement.SetAttributeValue("Folder", WellKnownFolderName.DeletedItems.ToString())
-                Else
-                    tElement.Remove()
-                End If
+                m_Service.ItemElement(tStore, m_Id).SetAttributeValue("Folder", WellKnownFolderName.DeletedItems.ToString())
                 MailboxStore.Write(tStore)
             End SyncLock
         End Sub
@@ -101,11 +92,7 @@ Namespace Microsoft.Exchange.WebServices.Data
 
         Public ReadOnly Property Body As MessageBody
             Get
-                Dim tText As String = If(CStr(Value("Body")), String.Empty)
-                If m_BodyType = BodyType.HTML Then
-                    tText = "<html><body>" & WebUtility.HtmlEncode(tText).Replace(vbLf, "<br>" & vbLf) & "</body></html>"
-                End If
-                Return New MessageBody(m_BodyType, tText)
+                Return New MessageBody(If(CStr(Value("Body")), String.Empty))
             End Get
         End Property
 
@@ -176,7 +163,6 @@ Namespace Microsoft.Exchange.WebServices.Data
                 For Each tProperty As PropertyDefinitionBase In propertySet.Properties
                     m_Loaded.Add(tProperty.Key)
                 Next
-                If propertySet.RequestedBodyType.HasValue Then m_BodyType = propertySet.RequestedBodyType.Value
             End If
         End Sub
 

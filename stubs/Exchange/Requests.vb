@@ -71,8 +71,8 @@ Namespace Microsoft.Exchange.WebServices.Data
 
         Public ReadOnly Property BasePropertySet As BasePropertySet
 
-        ''' <summary>Unset gives the body as stored (text); HTML wraps it in a small HTML page.</summary>
-        Public Property RequestedBodyType As BodyType?
+        ''' <summary>The body is always given as stored, as text.</summary>
+        Public Property RequestedBodyType As BodyType
 
         Public Sub Add(ByVal propertyDefinition As PropertyDefinitionBase)
             Properties.Add(propertyDefinition)
@@ -93,26 +93,27 @@ Namespace Microsoft.Exchange.WebServices.Data
         ''' <summary>Nothing loads the first-class properties.</summary>
         Public Property PropertySet As PropertySet
         Public ReadOnly Property OrderBy As New OrderByCollection
-        Public Property Traversal As ItemTraversal = ItemTraversal.Shallow
+        ''' <summary>Shallow is the only traversal: the store holds no soft-deleted or associated items.</summary>
+        Public Property Traversal As ItemTraversal
     End Class
 
-    ''' <summary>Sort keys in order of precedence; compares items by their stored values.</summary>
+    ''' <summary>Ascending sort keys in order of precedence; compares items by their stored values.</summary>
     Public Class OrderByCollection
         Implements IComparer(Of Item)
 
-        Private ReadOnly m_Orders As New List(Of KeyValuePair(Of PropertyDefinitionBase, SortDirection))
+        Private ReadOnly m_Orders As New List(Of PropertyDefinitionBase)
 
         Friend Sub New()
         End Sub
 
         Public Sub Add(ByVal propertyDefinition As PropertyDefinitionBase, ByVal direction As SortDirection)
-            m_Orders.Add(New KeyValuePair(Of PropertyDefinitionBase, SortDirection)(propertyDefinition, direction))
+            m_Orders.Add(propertyDefinition)
         End Sub
 
         Private Function Compare(ByVal x As Item, ByVal y As Item) As Integer Implements IComparer(Of Item).Compare
-            For Each tOrder In m_Orders
-                Dim tResult As Integer = Comparer(Of Object).Default.Compare(x.RawValue(tOrder.Key.Key), y.RawValue(tOrder.Key.Key))
-                If tResult <> 0 Then Return If(tOrder.Value = SortDirection.Descending, -tResult, tResult)
+            For Each tOrder As PropertyDefinitionBase In m_Orders
+                Dim tResult As Integer = Comparer(Of Object).Default.Compare(x.RawValue(tOrder.Key), y.RawValue(tOrder.Key))
+                If tResult <> 0 Then Return tResult
             Next
             Return 0
         End Function
@@ -139,8 +140,8 @@ Namespace Microsoft.Exchange.WebServices.Data
         Friend MustOverride Function Matches(ByVal target As Item) As Boolean
 
         ''' <summary>
-        ''' The property's text contains the value (Substring, the default), starts with it
-        ''' (Prefixed) or equals it (FullString); case is ignored with IgnoreCase (the default).
+        ''' The property's text contains the value (Substring, the default) or starts with it
+        ''' (Prefixed); case is ignored.
         ''' </summary>
         Public Class ContainsSubstring
             Inherits SearchFilter
@@ -148,7 +149,6 @@ Namespace Microsoft.Exchange.WebServices.Data
             Private ReadOnly m_Property As PropertyDefinitionBase
             Private ReadOnly m_Value As String
             Private ReadOnly m_Containment As ContainmentMode
-            Private ReadOnly m_Comparison As ComparisonMode
 
             Public Sub New(ByVal propertyDefinition As PropertyDefinitionBase, ByVal value As String)
                 Me.New(propertyDefinition, value, ContainmentMode.Substring, ComparisonMode.IgnoreCase)
@@ -159,19 +159,13 @@ Namespace Microsoft.Exchange.WebServices.Data
                 m_Property = propertyDefinition
                 m_Value = value
                 m_Containment = containment
-                m_Comparison = comparison
             End Sub
 
             Friend Overrides Function Matches(ByVal target As Item) As Boolean
                 Dim tText As String = CStr(target.RawValue(m_Property.Key))
                 If tText Is Nothing OrElse m_Value Is Nothing Then Return False
-                Dim tMode As StringComparison = If(m_Comparison = ComparisonMode.IgnoreCase,
-                                                   StringComparison.OrdinalIgnoreCase, StringComparison.Ordinal)
-                Select Case m_Containment
-                    Case ContainmentMode.FullString : Return String.Equals(tText, m_Value, tMode)
-                    Case ContainmentMode.Prefixed : Return tText.StartsWith(m_Value, tMode)
-                    Case Else : Return tText.IndexOf(m_Value, tMode) >= 0
-                End Select
+                If m_Containment = ContainmentMode.Prefixed Then Return tText.StartsWith(m_Value, StringComparison.OrdinalIgnoreCase)
+                Return tText.IndexOf(m_Value, StringComparison.OrdinalIgnoreCase) >= 0
             End Function
         End Class
 
@@ -200,9 +194,6 @@ Namespace Microsoft.Exchange.WebServices.Data
 #Region "Folders and mailboxes"
 
     Public Class Mailbox
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal smtpAddress As String)
             Address = smtpAddress
         End Sub
@@ -211,7 +202,7 @@ Namespace Microsoft.Exchange.WebServices.Data
         Public Property Name As String
     End Class
 
-    ''' <summary>A well-known folder of a mailbox; without a mailbox, the impersonated user's.</summary>
+    ''' <summary>A well-known folder of a mailbox.</summary>
     Public Class FolderId
         Public Sub New(ByVal folderName As WellKnownFolderName, ByVal mailbox As Mailbox)
             Me.FolderName = folderName
@@ -224,11 +215,9 @@ Namespace Microsoft.Exchange.WebServices.Data
 
     Public Class ImpersonatedUserId
         Public Sub New(ByVal idType As ConnectingIdType, ByVal id As String)
-            Me.IdType = idType
             Me.Id = id
         End Sub
 
-        Public Property IdType As ConnectingIdType
         Public Property Id As String
     End Class
 

@@ -38,12 +38,10 @@ Namespace Microsoft.Exchange.WebServices.Data
                                   ByVal view As ItemView) As FindItemsResults(Of Item)
             RequireUrl("FindItems")
             Dim tFound As New List(Of Item)
-            If view.Traversal = ItemTraversal.Shallow Then
-                For Each tElement As XElement In FolderElements(MailboxStore.Read(), parentFolderId)
-                    Dim tItem As Item = Item.FromElement(Me, tElement, view.PropertySet)
-                    If searchFilter Is Nothing OrElse searchFilter.Matches(tItem) Then tFound.Add(tItem)
-                Next
-            End If
+            For Each tElement As XElement In FolderElements(MailboxStore.Read(), parentFolderId)
+                Dim tItem As Item = Item.FromElement(Me, tElement, view.PropertySet)
+                If searchFilter Is Nothing OrElse searchFilter.Matches(tItem) Then tFound.Add(tItem)
+            Next
             Return New FindItemsResults(Of Item)(tFound.OrderBy(Function(i) i, view.OrderBy).Take(view.PageSize).ToList())
         End Function
 
@@ -62,17 +60,13 @@ Namespace Microsoft.Exchange.WebServices.Data
                                     ByVal returnContactDetails As Boolean) As NameResolutionCollection
             RequireUrl("ResolveName")
             Dim tFound As New List(Of NameResolution)
-            If searchScope <> ResolveNameSearchLocation.ContactsOnly AndAlso Not String.IsNullOrEmpty(nameToResolve) Then
-                Dim tAddress As String = nameToResolve.Trim()
-                If tAddress.StartsWith("smtp:", StringComparison.OrdinalIgnoreCase) Then tAddress = tAddress.Substring(5)
-                For Each tMailbox As XElement In MailboxStore.Read().Root.Elements("Mailbox")
-                    If String.Equals(CStr(tMailbox.Attribute("Address")), tAddress, StringComparison.OrdinalIgnoreCase) Then
-                        Dim tResult As New Mailbox(CStr(tMailbox.Attribute("Address")))
-                        tResult.Name = CStr(tMailbox.Attribute("Name"))
-                        tFound.Add(New NameResolution(tResult))
-                    End If
-                Next
-            End If
+            For Each tMailbox As XElement In MailboxStore.Read().Root.Elements("Mailbox")
+                If String.Equals(CStr(tMailbox.Attribute("Address")), nameToResolve.Trim(), StringComparison.OrdinalIgnoreCase) Then
+                    Dim tResult As New Mailbox(CStr(tMailbox.Attribute("Address")))
+                    tResult.Name = CStr(tMailbox.Attribute("Name"))
+                    tFound.Add(New NameResolution(tResult))
+                End If
+            Next
             Return New NameResolutionCollection(tFound)
         End Function
 
@@ -94,31 +88,17 @@ Namespace Microsoft.Exchange.WebServices.Data
             Return tMailbox
         End Function
 
-        ''' <summary>The elements in a folder of the FolderId's mailbox, else the impersonated user's.</summary>
+        ''' <summary>The elements in a folder of the FolderId's mailbox.</summary>
         Private Function FolderElements(ByVal store As XDocument, ByVal folder As FolderId) As IEnumerable(Of XElement)
-            Dim tAddress As String
-            If folder.Mailbox IsNot Nothing AndAlso Not String.IsNullOrEmpty(folder.Mailbox.Address) Then
-                tAddress = folder.Mailbox.Address
-            ElseIf ImpersonatedUserId IsNot Nothing Then
-                tAddress = ImpersonatedUserId.Id
-            Else
-                Throw New InvalidOperationException("No mailbox is given: the FolderId has no Mailbox and no user is impersonated.")
-            End If
             Dim tFolder As String = folder.FolderName.ToString()
-            Return MailboxElement(store, tAddress).Elements().Where(
+            Return MailboxElement(store, folder.Mailbox.Address).Elements().Where(
                 Function(e) String.Equals(Item.FolderOf(e), tFolder, StringComparison.OrdinalIgnoreCase)).ToList()
         End Function
 
-        ''' <summary>An item's element by its id: in the impersonated user's mailbox, else in any mailbox.</summary>
+        ''' <summary>An item's element by its id, in the impersonated user's mailbox.</summary>
         Friend Function ItemElement(ByVal store As XDocument, ByVal id As ItemId) As XElement
             If id Is Nothing OrElse String.IsNullOrEmpty(id.UniqueId) Then Throw New ArgumentNullException("id")
-            Dim tMailboxes As IEnumerable(Of XElement)
-            If ImpersonatedUserId Is Nothing Then
-                tMailboxes = store.Root.Elements("Mailbox")
-            Else
-                tMailboxes = {MailboxElement(store, ImpersonatedUserId.Id)}
-            End If
-            Dim tElement As XElement = tMailboxes.Elements().FirstOrDefault(Function(e) CStr(e.Attribute("Id")) = id.UniqueId)
+            Dim tElement As XElement = MailboxElement(store, ImpersonatedUserId.Id).Elements().FirstOrDefault(Function(e) CStr(e.Attribute("Id")) = id.UniqueId)
             If tElement Is Nothing Then
                 Throw New InvalidOperationException(String.Format("The item {0} was not found in the store.", id.UniqueId))
             End If
@@ -146,7 +126,7 @@ Namespace Microsoft.Exchange.WebServices.Data
             SyncLock MailboxStore.Gate
                 Dim tStore As XDocument = MailboxStore.Read()
                 Dim tItem As XElement = m_Service.ItemElement(tStore, itemId)
-                Dim tCall As New PhoneCall(Guid.NewGuid().ToString("N"), itemId, dialString)
+                Dim tCall As New PhoneCall(Guid.NewGuid().ToString("N"))
                 tStore.Root.Add(New XElement("PhoneCall",
                     New XAttribute("Id", tCall.Id),
                     New XAttribute("Mailbox", CStr(tItem.Parent.Attribute("Address"))),
@@ -160,15 +140,11 @@ Namespace Microsoft.Exchange.WebServices.Data
     End Class
 
     Public Class PhoneCall
-        Friend Sub New(ByVal id As String, ByVal itemId As ItemId, ByVal dialString As String)
+        Friend Sub New(ByVal id As String)
             Me.Id = id
-            Me.ItemId = itemId
-            Me.DialString = dialString
         End Sub
 
         Public ReadOnly Property Id As String
-        Public ReadOnly Property ItemId As ItemId
-        Public ReadOnly Property DialString As String
     End Class
 
     Public Class FindItemsResults(Of T As Item)

@@ -19,7 +19,6 @@ Public Class ApplicationPoolCollection
 
     ''' <summary>Adds a pool running as its own pool identity.</summary>
     Public Function Add(name As String) As ApplicationPool
-        If Item(name) IsNot Nothing Then Throw New ArgumentException("An application pool named '" & name & "' already exists.", "name")
         Dim element As XElement =
             <add name=<%= name %>>
                 <processModel identityType=<%= ProcessModelIdentityType.ApplicationPoolIdentity.ToString() %>/>
@@ -35,12 +34,6 @@ Public Class ApplicationPool
         m_Element = element
     End Sub
 
-    Public ReadOnly Property Name() As String
-        Get
-            Return m_Element.@name
-        End Get
-    End Property
-
     Public ReadOnly Property ProcessModel() As ApplicationPoolProcessModel
         Get
             Return New ApplicationPoolProcessModel(ServerManager.Child(m_Element, "processModel"))
@@ -55,12 +48,7 @@ Public Class ApplicationPoolProcessModel
         m_Element = element
     End Sub
 
-    Public Property IdentityType() As ProcessModelIdentityType
-        Get
-            Dim value As ProcessModelIdentityType
-            If [Enum].TryParse(m_Element.@identityType, value) Then Return value
-            Return ProcessModelIdentityType.ApplicationPoolIdentity
-        End Get
+    Public WriteOnly Property IdentityType() As ProcessModelIdentityType
         Set(value As ProcessModelIdentityType)
             m_Element.@identityType = value.ToString()
         End Set
@@ -75,10 +63,7 @@ Public Class ApplicationPoolProcessModel
         End Set
     End Property
 
-    Public Property Password() As String
-        Get
-            Return If(m_Element.@password, String.Empty)
-        End Get
+    Public WriteOnly Property Password() As String
         Set(value As String)
             m_Element.@password = value
         End Set

@@ -27,13 +27,11 @@ Public Class ServerManager
 
     ''' <summary>
     ''' Records a site's state in the file straight away, leaving every other entry as the file
-    ''' has it. A site that is not in the file yet (never committed) is left alone.
+    ''' has it.
     ''' </summary>
     Friend Shared Sub SaveSiteState(siteName As String, state As ObjectState)
-        If Not File.Exists(ConfigPath) Then Return
         Dim document As XDocument = LoadDocument()
         Dim site As XElement = FindByName(document.Root.<system.applicationHost>.<sites>.<site>, siteName)
-        If site Is Nothing Then Return
         site.@state = state.ToString()
         SaveDocument(document)
     End Sub

@@ -22,7 +22,6 @@ Public Class SiteCollection
     ''' itself, so it is recorded as started.
     ''' </summary>
     Public Function Add(name As String, bindingProtocol As String, bindingInformation As String, physicalPath As String) As Site
-        If Item(name) IsNot Nothing Then Throw New ArgumentException("A site named '" & name & "' already exists.", "name")
         Dim element As XElement =
             <site name=<%= name %> state=<%= ObjectState.Started.ToString() %>>
                 <application path="/">
@@ -49,13 +48,9 @@ Public Class Site
         End Get
     End Property
 
-    ''' <summary>The recorded state; a site with none recorded is stopped.</summary>
     Public ReadOnly Property State() As ObjectState
         Get
-            Dim value As ObjectState
-            If m_Element.@state Is Nothing Then Return ObjectState.Stopped
-            If [Enum].TryParse(m_Element.@state, value) Then Return value
-            Return ObjectState.Unknown
+            Return [Enum].Parse(GetType(ObjectState), m_Element.@state)
         End Get
     End Property
 
@@ -96,23 +91,11 @@ Public Class BindingCollection
         m_Element = element
     End Sub
 
-    Public ReadOnly Property Count() As Integer
-        Get
-            Return m_Element.<binding>.Count()
-        End Get
-    End Property
-
     Default Public ReadOnly Property Item(index As Integer) As Binding
         Get
             Return New Binding(m_Element.<binding>(index))
         End Get
     End Property
-
-    Public Function Add(bindingInformation As String, bindingProtocol As String) As Binding
-        Dim element As XElement = <binding protocol=<%= bindingProtocol %> bindingInformation=<%= bindingInformation %>/>
-        m_Element.Add(element)
-        Return New Binding(element)
-    End Function
 End Class
 
 Public Class Binding
@@ -129,12 +112,6 @@ Public Class Binding
         Set(value As String)
             m_Element.@bindingInformation = value
         End Set
-    End Property
-
-    Public ReadOnly Property Protocol() As String
-        Get
-            Return m_Element.@protocol
-        End Get
     End Property
 End Class
 

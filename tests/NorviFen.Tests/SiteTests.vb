@@ -118,7 +118,7 @@ Public Class SiteTests
         Site.Register({})
         Dim Screen As XElement = New Phone(Phone.Registered).Get("directory.aspx?action=list&mobile=false&f=&l=").Xml
         Dim Entries = Screen.Elements("DirectoryEntry").Select(Function(e) e.Element("Name").Value & "=" & e.Element("Telephone").Value).ToArray()
-        Assert.Equal({"Alice Archer=4001", "Bob Baker=4002", "Carol Clark=4003", "Edward Ellis=902079460321", "Erin Evans=902079460155", "NorviFen Freeware=95555550100"}, Entries)
+        Assert.Equal({"Alice Archer=4001", "Bob Baker=4002", "Carol Clark=4003", "Edward Ellis=902079460321", "Erin Evans=902079460155", "Fiona Fox=4401", "NorviFen Freeware=95555550100"}, Entries)
         Assert.Equal("Page 1 of 1", Screen.Element("Prompt").Value)
         Assert.Null(SoftKeyUrl(Screen, "Next"))
     End Sub

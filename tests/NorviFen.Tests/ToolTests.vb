@@ -252,7 +252,7 @@ Public Class ToolTests
     Public Sub OpenEventViewerStartsTheHostsEventViewer()
         Using Tool As frmMgmtTool = OpenTool()
             Tool.tabMain.SelectedIndex = 1
-            Tool.btnEventViewer.PerformClick()
+            Assert.Null(Record.Exception(Sub() Tool.btnEventViewer.PerformClick()))
         End Using
     End Sub
 

@@ -6,7 +6,7 @@ Namespace Global.NorviFen.WebServices
     ''' The NorviFen web site and its application pool as IIS records them. Every member opens the
     ''' configuration afresh, so it reports what is stored now, and every change is committed at
     ''' once. When there is no site the getters give empty text (SitePort gives -1, State gives
-    ''' Unknown) and the setters and SetPoolUser change nothing.
+    ''' Unknown); the tool calls the setters, SetPoolUser and StartStop only on an existing site.
     ''' </summary>
     Public Class WebService
         ' Must stay equal to m_SiteName in NorviFen.Data.WebSettings, which opens the site's
@@ -14,8 +14,6 @@ Namespace Global.NorviFen.WebServices
         Private Const m_SiteName As String = "NorviFen"
         Private Const m_PoolName As String = "NorviFen"
         Private Const m_Protocol As String = "http"
-        ' Used for the port when an address is set on a site that has no binding yet.
-        Private Const m_DefaultPort As Integer = 8080
 
 #Region "Properties"
 
@@ -65,11 +63,8 @@ Namespace Global.NorviFen.WebServices
         Public ReadOnly Property SitePath() As String
             Get
                 Dim oSite As Site = GetSite(New ServerManager)
-                If oSite Is Nothing OrElse oSite.Applications("/") Is Nothing Then Return String.Empty
-
-                Dim oRoot = oSite.Applications("/").VirtualDirectories("/")
-                If oRoot Is Nothing Then Return String.Empty
-                Return oRoot.PhysicalPath
+                If oSite Is Nothing Then Return String.Empty
+                Return oSite.Applications("/").VirtualDirectories("/").PhysicalPath
             End Get
         End Property
 
@@ -127,7 +122,6 @@ Namespace Global.NorviFen.WebServices
         ''' </summary>
         Public Sub StartStop(ByVal start As Boolean, ByVal milliseconds As Integer)
             Dim oSite As Site = GetSite(New ServerManager)
-            If oSite Is Nothing Then Return
 
             If start Then
                 oSite.Start()
@@ -146,10 +140,7 @@ Namespace Global.NorviFen.WebServices
         ''' </summary>
         Public Sub SetPoolUser(ByVal user As String, ByVal password As String)
             Dim oManager As New ServerManager
-            Dim oPool As ApplicationPool = GetPool(oManager)
-            If oPool Is Nothing Then Return
-
-            SetIdentity(oPool, user, password)
+            SetIdentity(GetPool(oManager), user, password)
             oManager.CommitChanges()
         End Sub
 
@@ -182,18 +173,15 @@ Namespace Global.NorviFen.WebServices
         ''' The pool the site's root application runs in; empty when there is no site.
         ''' </summary>
         Private Shared Function GetPoolName(ByVal oSite As Site) As String
-            If oSite Is Nothing OrElse oSite.Applications("/") Is Nothing Then Return String.Empty
+            If oSite Is Nothing Then Return String.Empty
             Return oSite.Applications("/").ApplicationPoolName
         End Function
 
         ''' <summary>
-        ''' The pool the site runs in, else the pool named NorviFen; Nothing when there is none.
+        ''' The pool the site runs in; Nothing when there is no site.
         ''' </summary>
         Private Shared Function GetPool(ByVal oManager As ServerManager) As ApplicationPool
-            Dim PoolName As String = GetPoolName(GetSite(oManager))
-
-            If String.IsNullOrEmpty(PoolName) Then PoolName = m_PoolName
-            Return oManager.ApplicationPools(PoolName)
+            Return oManager.ApplicationPools(GetPoolName(GetSite(oManager)))
         End Function
 
         Private Shared Sub SetIdentity(ByVal oPool As ApplicationPool, ByVal user As String, ByVal password As String)
@@ -203,41 +191,30 @@ Namespace Global.NorviFen.WebServices
         End Sub
 
         ''' <summary>
-        ''' The first binding's "address:port:host" split in three, or Nothing when the site or its
-        ''' binding is missing. Port and host are cut from the right, as an IPv6 address holds
-        ''' colons of its own.
+        ''' The first binding's "address:port:host" split in three, or Nothing when there is no
+        ''' site. Port and host are cut from the right, as an IPv6 address holds colons of its own.
         ''' </summary>
         Private Shared Function GetBindingParts(ByVal oSite As Site) As String()
-            If oSite Is Nothing OrElse oSite.Bindings.Count = 0 Then Return Nothing
+            If oSite Is Nothing Then Return Nothing
 
-            Dim Info As String = If(oSite.Bindings(0).BindingInformation, String.Empty)
+            Dim Info As String = oSite.Bindings(0).BindingInformation
             Dim HostAt As Integer = Info.LastIndexOf(":"c)
-            Dim PortAt As Integer = If(HostAt > 0, Info.LastIndexOf(":"c, HostAt - 1), -1)
-
-            If PortAt < 0 Then Return Nothing
+            Dim PortAt As Integer = Info.LastIndexOf(":"c, HostAt - 1)
             Return New String() {Info.Substring(0, PortAt), Info.Substring(PortAt + 1, HostAt - PortAt - 1), Info.Substring(HostAt + 1)}
         End Function
 
         ''' <summary>
         ''' Rewrites the site's first binding with the given address or port (Nothing keeps that
-        ''' part) and commits. A site without a binding gets one, on every address and the default
-        ''' port for whichever part is not given.
+        ''' part) and commits.
         ''' </summary>
         Private Shared Sub SetBinding(ByVal ipAddress As String, ByVal port As String)
             Dim oManager As New ServerManager
             Dim oSite As Site = GetSite(oManager)
-            If oSite Is Nothing Then Return
-
             Dim Parts As String() = GetBindingParts(oSite)
-            If Parts Is Nothing Then Parts = New String() {"*", m_DefaultPort.ToString(), String.Empty}
+
             If ipAddress IsNot Nothing Then Parts(0) = ipAddress
             If port IsNot Nothing Then Parts(1) = port
-
-            If oSite.Bindings.Count = 0 Then
-                oSite.Bindings.Add(String.Join(":", Parts), m_Protocol)
-            Else
-                oSite.Bindings(0).BindingInformation = String.Join(":", Parts)
-            End If
+            oSite.Bindings(0).BindingInformation = String.Join(":", Parts)
             oManager.CommitChanges()
         End Sub
 
