@@ -740,6 +740,9 @@ Public Class frmMgmtTool
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         SaveAllSettings()
         btnApply.Enabled = False
+        ' Apply has just greyed itself, and Mono gives the focus back after a message box only to an
+        ' enabled control; on OK the form keeps it, so a click on a list row can select the row.
+        btnOk.Focus()
     End Sub
 
     Private Sub btnDeviceAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeviceAdd.Click
