@@ -555,7 +555,8 @@ Public Class frmMgmtTool
     ''' <summary>
     ''' ItemCheck fires before the new state is applied, so CheckedItems does not yet include
     ''' e.Index here. Unchecking the other items re-enters this handler with NewValue Unchecked,
-    ''' which skips the loop. This keeps at most one address checked.
+    ''' which skips the loop. This keeps at most one address checked. A click on the only checked
+    ''' address, which is then the selected one, leaves it checked, so exactly one stays checked.
     ''' </summary>
     Private Sub lstIPAddress_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstIPAddress.ItemCheck
         If e.NewValue = CheckState.Checked Then
@@ -565,6 +566,8 @@ Public Class frmMgmtTool
                     lstIPAddress.SetItemChecked(i, False)
                 End If
             Next i
+        ElseIf lstIPAddress.CheckedIndices.Count = 1 AndAlso e.Index = lstIPAddress.SelectedIndex Then
+            e.NewValue = CheckState.Checked
         End If
         OnChanged()
     End Sub
@@ -668,10 +671,10 @@ Public Class frmMgmtTool
         'validate then save room settings
         If Utilities.IsValidEmail(txtRoomMB.Text) Then
             ' Takes the first i from 1 to Count+1 for which FindItemWithText finds no item
-            ' starting with that text. For example, with IDs 1, 2 and 4 the new ID is 3. Exit For
-            ' ensures only one room is added per click.
+            ' with exactly that text. For example, with IDs 1, 2 and 4 the new ID is 3, and with IDs
+            ' 2 to 10 it is 1. Exit For ensures only one room is added per click.
             For i As Integer = 1 To lsvRoom.Items.Count + 1
-                If lsvRoom.FindItemWithText(i.ToString()) Is Nothing Then
+                If lsvRoom.FindItemWithText(i.ToString(), False, 0, False) Is Nothing Then
                     oXmlData.SetRoom(txtRoomMB.Text)
                     Dim item As New ListViewItem
                     item.Text = i.ToString()

@@ -54,9 +54,9 @@ Public Class Rooms
             Me.Response.AddHeader("Refresh", RefreshTime() & "; url=" & sPageURL & "?page=" & items.PageIndex)
         End If
 
-        ' Replace is case-sensitive. For example, ".../room.aspx" with ID 7 gives
+        ' Replace ignores case. For example, ".../Room.aspx" with ID 7 gives
         ' ".../image.aspx?id=7".
-        oDec.IPPhoneImageFile.URL = sPageURL.Replace("room.aspx", "image.aspx?id=") & TotalItems
+        oDec.IPPhoneImageFile.URL = Replace(sPageURL, "room.aspx", "image.aspx?id=", , , CompareMethod.Text) & TotalItems
 
         Response.Write(oDec.getXML)
     End Sub

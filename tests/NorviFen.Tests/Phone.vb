@@ -32,7 +32,7 @@ Public Class Phone
         End Property
         Public ReadOnly Property Xml() As XElement
             Get
-                Return XElement.Parse(Text.TrimStart(ChrW(&HFEFF)))
+                Return XElement.Parse(Text)
             End Get
         End Property
     End Class

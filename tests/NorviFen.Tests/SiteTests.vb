@@ -52,6 +52,9 @@ Public Class SiteTests
         Site.WithSettings(Sub()
                               Dim Screen As XElement = New Phone(Phone.Unknown).Get("viewvoice.aspx?action=list").Xml
                               Assert.Equal({"Alice Archer (20 seconds)"}, Names(Screen, "MenuItem"))
+                              ' the name as the query gives it, in lower case and with a space
+                              Screen = New Phone("127.0.0.4").Get("viewvoice.aspx?action=list&name=%20sep00112233a099").Xml
+                              Assert.Equal({"Alice Archer (20 seconds)"}, Names(Screen, "MenuItem"))
                           End Sub, "Phone.AutoRegister", "False")
     End Sub
 
@@ -121,6 +124,9 @@ Public Class SiteTests
         Assert.Equal({"Alice Archer=4001", "Bob Baker=4002", "Carol Clark=4003", "Edward Ellis=902079460321", "Erin Evans=902079460155", "Fiona Fox=4401", "NorviFen Freeware=95555550100"}, Entries)
         Assert.Equal("Page 1 of 1", Screen.Element("Prompt").Value)
         Assert.Null(SoftKeyUrl(Screen, "Next"))
+        ' only the first pair of three country codes translates
+        Site.WithSettings(Sub() Assert.Contains(New Phone(Phone.Registered).Get("directory.aspx?action=list&mobile=false&f=Edward&l=").Xml.Elements("DirectoryEntry"),
+                                                Function(e) e.Element("Telephone").Value = "902079460321"), "Phone.CountryCode", "44;0;33")
     End Sub
 
     <Fact>
@@ -208,6 +214,7 @@ Public Class SiteTests
 
         Dim Fixed As Phone.Answer = Caller.Get("room.aspx?id=2")
         Assert.Equal("http://127.0.0.1:8080/image.aspx?id=2", Fixed.Xml.Element("URL").Value)
+        Assert.Equal("http://127.0.0.1:8080/image.aspx?id=2", Caller.Get("Room.aspx?id=2").Xml.Element("URL").Value)
         Dim Refresh As Integer = CInt(Fixed.Headers("Refresh").Split(";"c)(0))
         Assert.InRange(Refresh, 1, Math.Min(600, (60 - Date.Now.Minute) * 60))
     End Sub
@@ -240,7 +247,9 @@ Public Class SiteTests
 
     <Fact>
     Public Sub ServicesMenuListsTheConfiguredEntries()
-        Dim Menu As XElement = New Phone(Phone.Registered).Get("services.aspx").Xml
+        Dim Answer As Phone.Answer = New Phone(Phone.Registered).Get("services.aspx")
+        Assert.StartsWith("<?xml version=""1.0"" encoding=""utf-8""?>", Answer.Text)
+        Dim Menu As XElement = Answer.Xml
         Assert.Equal("NorviFen Services", Menu.Element("Title").Value)
         Assert.Equal({"Directory", "Visual Voicemail", "Room Calendar"}, Names(Menu, "MenuItem"))
         Assert.Equal("http://127.0.0.1:8080/directory.aspx", Menu.Element("MenuItem").Element("URL").Value)

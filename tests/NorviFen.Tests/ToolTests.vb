@@ -123,6 +123,12 @@ Public Class ToolTests
                 End If
             Next
         End Using
+        ' the check rests on the bind alone: an earlier search or a wrong password changes nothing
+        Dim Directory As New LDAP
+        Directory.GetMailBox("4999")
+        Assert.True(Directory.ValidateADLogin(ServiceAccount, "Secret123!"))
+        Assert.False(Directory.ValidateADLogin(ServiceAccount, "wrong"))
+        Assert.NotEmpty(Directory.GetUserDirectory("", "", False))
     End Sub
 
 #End Region
@@ -192,6 +198,22 @@ Public Class ToolTests
     End Sub
 
     <Fact>
+    Public Sub RoomAddTakesTheFreedIdOneBesideIdTen()
+        Site.Register(Enumerable.Range(1, 10).Select(Function(i) "room" & i & "@example.com").ToArray())
+        Dim Settings As New XmlSettings
+        Settings.RemoveRoom(1)
+        Settings.Save()
+        KeepingSiteFiles(Sub()
+                             Using Tool As frmMgmtTool = OpenTool()
+                                 Tool.tabMain.SelectedIndex = 2
+                                 Tool.txtRoomMB.Text = "room11@example.com"
+                                 Tool.btnRoomAdd.PerformClick()
+                                 Assert.Equal("1", Tool.lsvRoom.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(1).Text = "room11@example.com").Text)
+                             End Using
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PhonesAreAddedAndAutoRegisterSaved()
         Site.Register({})
         KeepingSiteFiles(Sub()
@@ -223,6 +245,13 @@ Public Class ToolTests
             Assert.Equal(String.Format("http://{0}:{1}/viewvoice.aspx", Address, Port), Tool.urlViewVoice.Text)
             Assert.Equal(String.Format("http://{0}:{1}/room.aspx", Address, Port), Tool.urlRoomCalendar.Text)
             Assert.Equal(String.Format("http://{0}:{1}/services.aspx", Address, Port), Tool.urlServices.Text)
+            ' a click on the only checked address leaves it checked
+            Dim Checked As Integer = Tool.lstIPAddress.CheckedIndices(0)
+            Tool.tabMain.SelectedIndex = 0
+            Tool.lstIPAddress.SelectedIndex = Checked
+            Tool.lstIPAddress.SetItemChecked(Checked, False)
+            Tool.tabMain.SelectedIndex = 4
+            Assert.Equal(String.Format("http://{0}:{1}/room.aspx", Address, Port), Tool.urlRoomCalendar.Text)
         End Using
     End Sub
 

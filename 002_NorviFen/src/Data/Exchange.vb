@@ -279,6 +279,8 @@ Public Class Exchange
 
         If IsMobile = True Then
             SearchStyle = SearchOption.Mobile
+        Else
+            SearchStyle = SearchOption.Office
         End If
 
         Try
@@ -433,7 +435,7 @@ Public Class Exchange
                     Service.AutodiscoverUrl(ServiceEmail)
                 End If
             Else
-                Service.Url = New Uri(WebSettings.ExchangeWebServiceURL)
+                Service.Url = New Uri(ServiceURL)
             End If
 
             Service.ImpersonatedUserId = New ImpersonatedUserId(ConnectingIdType.SmtpAddress, MailBox)
@@ -496,7 +498,8 @@ Public Class Exchange
             Return True
         End If
 
-        If (sslPolicyErrors And SslPolicyErrors.RemoteCertificateChainErrors) <> 0 Then
+        ' Chain errors are only looked at when they come alone, so a name mismatch is refused.
+        If sslPolicyErrors = SslPolicyErrors.RemoteCertificateChainErrors Then
             If chain IsNot Nothing AndAlso chain.ChainStatus IsNot Nothing Then
                 Dim status As X509ChainStatus
                 For Each status In chain.ChainStatus

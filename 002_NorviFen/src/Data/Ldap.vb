@@ -167,6 +167,8 @@ Namespace Data
                 Dim CustomLogger As New ExceptionLogger()
                 CustomLogger.Log(ex)
                 Return DirectoryListings
+            Finally
+                If results IsNot Nothing Then results.Dispose()
             End Try
         End Function
 
@@ -218,9 +220,9 @@ Namespace Data
 #Region "Function ValidateADLogin"
 
         ''' <summary>
-        ''' The credentials are set on Root and left there after the call. The login counts as valid
-        ''' only when a search with the searcher's current filter returns an entry. A failed bind or
-        ''' an empty result gives False.
+        ''' The credentials are set on Root for the call only. The login counts as valid only when a
+        ''' search for any entry under the base returns one. A failed bind or an empty result gives
+        ''' False.
         ''' </summary>
         Public Function ValidateADLogin(ByVal LoginName As String, ByVal Password As String) As Boolean
             Dim Found, result As Boolean
@@ -229,6 +231,7 @@ Namespace Data
                 Me.Root.Username = LoginName
                 Me.Root.Password = Password
 
+                Me.Searcher.Filter = "(objectClass=*)"
                 Me.Searcher.SearchScope = System.DirectoryServices.SearchScope.Subtree
                 Try
                     Dim central As System.DirectoryServices.SearchResult = Me.Searcher.FindOne()
@@ -242,6 +245,11 @@ Namespace Data
                 Dim CustomLogger As New ExceptionLogger()
                 CustomLogger.Log(ex)
                 Return False
+            Finally
+                If Me.Root IsNot Nothing Then
+                    Me.Root.Username = Nothing
+                    Me.Root.Password = Nothing
+                End If
             End Try
 
         End Function
@@ -291,6 +299,8 @@ Namespace Data
                 Dim CustomLogger As New ExceptionLogger()
                 CustomLogger.Log(ex)
                 Return Nothing
+            Finally
+                If DomainCollection IsNot Nothing Then DomainCollection.Dispose()
             End Try
 
             Return LDAPDomainLookup

@@ -159,9 +159,9 @@ Namespace Data
         Public Shared Property PhoneCountryCode() As Array
             Get
                 If String.IsNullOrEmpty(GetKeyValue("Phone.CountryCode")) Then Return Nothing
-                ' The limit of 2 keeps at most two parts, so "44;1;33" gives "44" and "1;33". An
-                ' unset key returns Nothing, and callers must check for that before indexing.
-                Return Split(GetKeyValue("Phone.CountryCode"), ";", 2)
+                ' "44;1;33" gives "44", "1" and "33". An unset key returns Nothing, and callers must
+                ' check for that before indexing.
+                Return Split(GetKeyValue("Phone.CountryCode"), ";")
             End Get
             Set(ByVal Value As Array)
                 If Value Is Nothing Then

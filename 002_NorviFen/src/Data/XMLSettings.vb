@@ -8,6 +8,8 @@ Public Class XmlSettings
 
     Private Shared m_FileName As String = SitePath & "data\settings.xml"
     Private Shared m_XmlData As New XmlRoot
+    ' Requests share m_XmlData, so reloading, saving and changing its lists take this lock.
+    Private Shared ReadOnly m_Lock As New Object
 
     Public Property FileName() As String
         Get
@@ -46,15 +48,17 @@ Public Class XmlSettings
     End Property
 
     Public Function SetRoom(ByVal Mailbox As String) As Integer
-        Dim max As Integer = m_XmlData.Settings.Rooms.Count + 1
-        For i = 1 To max
+        SyncLock m_Lock
+            Dim max As Integer = m_XmlData.Settings.Rooms.Count + 1
+            For i = 1 To max
 
-            Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = i))
-            If Room Is Nothing Then
-                m_XmlData.Settings.Rooms.Add(New RoomType(i, Mailbox.Trim()))
-                Return 1
-            End If
-        Next
+                Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = i))
+                If Room Is Nothing Then
+                    m_XmlData.Settings.Rooms.Add(New RoomType(i, Mailbox.Trim()))
+                    Return 1
+                End If
+            Next
+        End SyncLock
         Return -1
     End Function
 
@@ -68,11 +72,13 @@ Public Class XmlSettings
     End Function
 
     Public Function RemoveRoom(ByVal ID As Integer) As Integer
-        Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = ID))
-        If Room IsNot Nothing Then
-            m_XmlData.Settings.Rooms.Remove(Room)
-            Return 1
-        End If
+        SyncLock m_Lock
+            Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = ID))
+            If Room IsNot Nothing Then
+                m_XmlData.Settings.Rooms.Remove(Room)
+                Return 1
+            End If
+        End SyncLock
         Return -1
     End Function
 
@@ -91,11 +97,13 @@ Public Class XmlSettings
     End Property
 
     Public Sub SetDevice(ByVal Name As String, ByVal Mailbox As String)
-        m_XmlData.Settings.Devices.Add(New DeviceType(Name.Trim().ToUpper(), Mailbox.Trim()))
+        SyncLock m_Lock
+            m_XmlData.Settings.Devices.Add(New DeviceType(Name.Trim().ToUpper(), Mailbox.Trim()))
+        End SyncLock
     End Sub
 
     Public Function GetDeviceMailBox(ByVal Name As String) As String
-        Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name)))
+        Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name.Trim().ToUpper())))
         If Device IsNot Nothing Then
             Return Device.MailBox
         Else
@@ -104,11 +112,13 @@ Public Class XmlSettings
     End Function
 
     Public Function RemoveDevice(ByVal Name As String) As Integer
-        Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name)))
-        If Device IsNot Nothing Then
-            m_XmlData.Settings.Devices.Remove(Device)
-            Return 1
-        End If
+        SyncLock m_Lock
+            Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name.Trim().ToUpper())))
+            If Device IsNot Nothing Then
+                m_XmlData.Settings.Devices.Remove(Device)
+                Return 1
+            End If
+        End SyncLock
         Return -1
     End Function
 
@@ -117,22 +127,30 @@ Public Class XmlSettings
     End Sub
 
     Public Sub Load()
-        m_XmlData = FromXML(New XmlRoot)
+        SyncLock m_Lock
+            m_XmlData = FromXML(New XmlRoot)
+        End SyncLock
     End Sub
 
 
     Public Sub Load(ByVal FileName As String)
-        m_FileName = FileName
-        m_XmlData = FromXML(New XmlRoot)
+        SyncLock m_Lock
+            m_FileName = FileName
+            m_XmlData = FromXML(New XmlRoot)
+        End SyncLock
     End Sub
 
     Public Sub Save()
-        ToXML(m_XmlData)
+        SyncLock m_Lock
+            ToXML(m_XmlData)
+        End SyncLock
     End Sub
 
     Public Sub Save(ByVal FileName As String)
-        m_FileName = FileName
-        ToXML(m_XmlData)
+        SyncLock m_Lock
+            m_FileName = FileName
+            ToXML(m_XmlData)
+        End SyncLock
     End Sub
 
     Private Function ToXML(ByVal [Object] As Object) As Boolean

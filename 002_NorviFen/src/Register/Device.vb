@@ -52,7 +52,7 @@ Namespace Register
 
             m_Name = If(String.IsNullOrEmpty(Name), Phone.HostName, Name)
             m_DN = Phone.PhoneDN
-            m_MailBox = Settings.GetDeviceMailBox(m_Name.Trim().ToUpper())
+            m_MailBox = Settings.GetDeviceMailBox(m_Name)
 
             If String.IsNullOrEmpty(m_MailBox) AndAlso WebSettings.PhoneAutoRegister Then
                 m_MailBox = New LDAP().GetMailBox(WebSettings.PhonePrefix & m_DN)

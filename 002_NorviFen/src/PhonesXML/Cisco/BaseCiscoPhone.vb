@@ -159,8 +159,9 @@ Namespace PhonesXML.Cisco
 
             _mem = New MemoryStream()
             ' Writing bytes through a UTF-8 writer makes the declaration say utf-8. Serializing to
-            ' a StringWriter would make it say utf-16.
-            Dim _xmlTextWriter As XmlTextWriter = New XmlTextWriter(_mem, Encoding.GetEncoding("UTF-8"))
+            ' a StringWriter would make it say utf-16. The writer's encoding writes no byte-order
+            ' mark, so the text starts at the declaration.
+            Dim _xmlTextWriter As XmlTextWriter = New XmlTextWriter(_mem, New UTF8Encoding(False))
 
             Serializer.Serialize(_xmlTextWriter, Component, _xmlns)
 

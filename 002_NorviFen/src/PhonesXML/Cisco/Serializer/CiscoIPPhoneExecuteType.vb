@@ -34,6 +34,7 @@ Namespace PhonesXML.Cisco.Serializer
             Dim msg As CiscoIPPhoneExecuteItemType = New CiscoIPPhoneExecuteItemType()
             msg.URL = url
             msg.Priority = priority
+            msg.PrioritySpecified = True
             listExecuteItem.Add(msg)
         End Sub
 

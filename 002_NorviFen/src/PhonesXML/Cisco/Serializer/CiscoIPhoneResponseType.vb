@@ -35,12 +35,13 @@ Namespace PhonesXML.Cisco.Serializer
         End Sub
 
         ''' <summary>
-        ''' Written as one ResponseItem element per array entry. While the array is Nothing, none
-        ''' are written.
+        ''' Written as one ResponseItem element per array entry. The getter rebuilds the array from
+        ''' the items that addResponseItem added, so a value given to the setter is replaced.
         ''' </summary>
         <System.Xml.Serialization.XmlElementAttribute("ResponseItem", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)> _
         Public Property ResponseItem() As CiscoIPPhoneResponseItemType()
             Get
+                responseItemField = listResponseItem.ToArray()
                 Return Me.responseItemField
             End Get
             Set(ByVal value As CiscoIPPhoneResponseItemType())
