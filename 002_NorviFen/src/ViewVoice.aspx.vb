@@ -158,7 +158,8 @@ Public Class ViewVoice
 
             End If
 
-            oPhone.IPPhoneText.addSoftKey("Exit", String.Format("{0}?action=list", sPageURL), 3)
+            ' The delete branch has already added Exit.
+            If Not (sMsgOpt = "delete") Then oPhone.IPPhoneText.addSoftKey("Exit", String.Format("{0}?action=list", sPageURL), 3)
 
         End If
 
