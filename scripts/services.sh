@@ -8,7 +8,7 @@
 #     with @TODAY@ replaced by today's date (the site finds it through EWS_STORE).
 #
 # Usage:
-#   bash scripts/services.sh start [SITE_ROOT]   SITE_ROOT defaults to 002_NorviFen/src;
+#   bash scripts/services.sh start [SITE_ROOT]   SITE_ROOT defaults to NorviFen/src;
 #                                                a relative SITE_ROOT is taken from the repo root.
 #   bash scripts/services.sh stop
 #   bash scripts/services.sh status
@@ -184,7 +184,7 @@ EOF
 }
 
 do_start() {
-    local site_arg="${1:-002_NorviFen/src}" site_root
+    local site_arg="${1:-NorviFen/src}" site_root
     case "$site_arg" in
         /*) site_root="$site_arg" ;;
         *)  site_root="$REPO/$site_arg" ;;

@@ -12,7 +12,7 @@ bash scripts/services.sh stop
 SITE="$REPO/.run/test-site"
 rm -rf "$SITE" "$REPO/.run/test-applicationHost.config"
 mkdir -p "$SITE/data"
-cp -r 002_NorviFen/src/bin 002_NorviFen/src/App_Browsers 002_NorviFen/src/*.aspx 002_NorviFen/src/Global.asax 002_NorviFen/src/web.config "$SITE/"
+cp -r NorviFen/src/bin NorviFen/src/App_Browsers NorviFen/src/*.aspx NorviFen/src/Global.asax NorviFen/src/web.config "$SITE/"
 
 trap 'bash scripts/services.sh stop' EXIT
 bash scripts/services.sh start "$SITE"
