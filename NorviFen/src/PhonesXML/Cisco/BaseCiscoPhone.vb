@@ -155,7 +155,6 @@ Namespace PhonesXML.Cisco
             ' and xmlns:xsd to the root element.
             Dim _xmlns As XmlSerializerNamespaces = New XmlSerializerNamespaces()
             _xmlns.Add("", "")
-            Dim _retval As String = Nothing
 
             _mem = New MemoryStream()
             ' Writing bytes through a UTF-8 writer makes the declaration say utf-8. Serializing to
@@ -165,42 +164,36 @@ Namespace PhonesXML.Cisco
 
             Serializer.Serialize(_xmlTextWriter, Component, _xmlns)
 
-            _mem = DirectCast(_xmlTextWriter.BaseStream, MemoryStream)
             ' Decoded with UTF-8 again, the same encoding the bytes were written with.
-            _retval = UTF8ByteArrayToString(_mem.ToArray())
-
-            Return _retval
+            Return UTF8ByteArrayToString(_mem.ToArray())
         End Function
 
         ''' <summary>
-        ''' status False drops the XML declaration entirely. True gives the same output as getXML(),
+        ''' includeDeclaration False drops the XML declaration entirely. True gives the same output as getXML(),
         ''' with a utf-8 declaration.
         ''' </summary>
-        Public Function getXML(ByVal status As Boolean) As String
-            If status = False Then
+        Public Function getXML(ByVal includeDeclaration As Boolean) As String
+            If includeDeclaration = False Then
                 Dim _xmlns As XmlSerializerNamespaces = New XmlSerializerNamespaces()
                 _xmlns.Add("", "")
 
                 Dim _xmlSettings As XmlWriterSettings = New XmlWriterSettings()
                 _xmlSettings.OmitXmlDeclaration = True
                 Dim _stringWriter As StringWriter = New StringWriter()
-                Dim _xmlWriter As String
                 ' The writer buffers its output. Leaving the Using block flushes it into the
                 ' StringWriter, so ToString must come after End Using.
                 Using _writer As XmlWriter = XmlWriter.Create(_stringWriter, _xmlSettings)
                     Serializer.Serialize(_writer, Component, _xmlns)
                 End Using
-                _xmlWriter = _stringWriter.ToString()
-                Return _xmlWriter
+                Return _stringWriter.ToString()
             Else
                 Return getXML()
             End If
         End Function
 
-        Private Function UTF8ByteArrayToString(ByVal characters As [Byte]()) As String
+        Private Function UTF8ByteArrayToString(ByVal bytes As [Byte]()) As String
             Dim encoding As New UTF8Encoding()
-            Dim constructedString As String = encoding.GetString(characters)
-            Return (constructedString)
+            Return encoding.GetString(bytes)
         End Function
     End Class
 End Namespace

@@ -9,7 +9,7 @@ Namespace PhonesXML.Cisco
 ''' </summary>
 Public Class DeviceInfo
 
-    Private m_XMLReader As XElement
+    Private m_DeviceXml As XElement
     Private m_IPAddress As String
 
     ''' <summary>
@@ -35,7 +35,7 @@ Public Class DeviceInfo
     Public ReadOnly Property HostName() As String
         Get
             If String.IsNullOrEmpty(GetElementValue("HostName")) Then Return String.Empty
-            Return m_XMLReader.Element("HostName")
+            Return m_DeviceXml.Element("HostName")
         End Get
     End Property
 
@@ -64,10 +64,10 @@ Public Class DeviceInfo
             ' A response carrying a DOCTYPE throws here and ends in the catch below.
             settings.DtdProcessing = DtdProcessing.Prohibit
             Using reader As XmlReader = XmlReader.Create(String.Format("http://{0}/DeviceInformationX", Me.m_IPAddress), settings)
-                Me.m_XMLReader = XElement.Load(reader)
+                Me.m_DeviceXml = XElement.Load(reader)
             End Using
         Catch ex As Exception
-            ' Failures are logged, not rethrown. m_XMLReader stays Nothing, so HostName gives an
+            ' Failures are logged, not rethrown. m_DeviceXml stays Nothing, so HostName gives an
             ' empty string and PhoneDN gives "-1".
             Dim LogError As New ExceptionLogger
             LogError.Log(ex)
@@ -78,10 +78,10 @@ Public Class DeviceInfo
     Private Function GetElementValue(ByVal Element As String) As String
 
         ' Check if our XML loaded
-        If Me.m_XMLReader Is Nothing Then Return Nothing
+        If Me.m_DeviceXml Is Nothing Then Return Nothing
 
         ' Return the inner text of the XElement Element
-        Return Me.m_XMLReader.Element(Element)
+        Return Me.m_DeviceXml.Element(Element)
 
     End Function
 

@@ -50,12 +50,12 @@ Namespace PhonesXML.Cisco.Serializer
                                ByVal width As UInt16, _
                                ByVal index As Int16)
 
-            Dim oType As New CiscoIPPhoneIconItemType
-            oType.Data = data
-            oType.Height = height
-            oType.Width = width
-            oType.Index = index
-            listIconType.Add(oType)
+            Dim oIconItem As New CiscoIPPhoneIconItemType
+            oIconItem.Data = data
+            oIconItem.Height = height
+            oIconItem.Width = width
+            oIconItem.Index = index
+            listIconType.Add(oIconItem)
 
         End Sub
 
