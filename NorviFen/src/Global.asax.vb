@@ -39,7 +39,7 @@ Public Class Global_asax
 
     Sub Session_Start(ByVal sender As Object, ByVal e As EventArgs)
 
-        Dim b As Boolean
+        Dim bCookies As Boolean
         Dim entry As EventLogEntryType
         Dim ELogger As ExceptionLogger
         Dim EventDetail As String
@@ -68,23 +68,17 @@ Public Class Global_asax
         Session("phonedn") = sPhoneDN
         Session("phonedisplay") = sDisplay
 
-        Dim browser As System.Web.HttpBrowserCapabilities = Request.Browser
-
-        If (browser.Cookies) Then
-            b = True
-        Else
-            b = False
-        End If
+        bCookies = Request.Browser.Cookies
 
         Dim sServerName As String = Request.ServerVariables("SERVER_NAME")
         Dim sPortNumber As String = Request.ServerVariables("SERVER_PORT")
-        Session("serverurl") = String.Format("http://{0}:{1}", sServerName, sPortNumber).ToString
+        Session("serverurl") = String.Format("http://{0}:{1}", sServerName, sPortNumber)
 
         ReportItems = New StringBuilder()
 
         entry = EventLogEntryType.Warning
 
-        If Not b Then
+        If Not bCookies Then
             ReportItems.Append("This device will not support the use of cookies.  Update the firmware of this phone to a firmware that supports cookies. ")
         Else
             If Device.IsRegistered Then
@@ -103,7 +97,7 @@ Public Class Global_asax
         Output.AppendFormat("  Phone Name: {0}", sPhoneName).AppendLine()
         Output.AppendFormat("  Phone DN: {0}", sPhoneDN).AppendLine()
         Output.AppendFormat("  Phone IP: {0}", sIP).AppendLine()
-        Output.AppendFormat("  Cookies: {0}", b.ToString).AppendLine()
+        Output.AppendFormat("  Cookies: {0}", bCookies.ToString).AppendLine()
         Output.AppendFormat("  Model: {0}", sModel).AppendLine()
         Output.AppendFormat("  Display: {0}", sDisplay).AppendLine()
         Output.AppendFormat("  SDK: {0}", sSDK).AppendLine()
@@ -117,7 +111,7 @@ Public Class Global_asax
 
 
         EventDetail = String.Format("[HN:{0}][DN:{1}][IP:{2}][Cookies:{3}][Model:{4}][Display:{5}][SDK:{6}]{7}", _
-                                    sPhoneName, sPhoneDN, sIP, b.ToString, sModel, sDisplay, sSDK, vbNewLine)
+                                    sPhoneName, sPhoneDN, sIP, bCookies.ToString, sModel, sDisplay, sSDK, vbNewLine)
 
     End Sub
 

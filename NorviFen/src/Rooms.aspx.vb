@@ -9,9 +9,9 @@ Public Class Rooms
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim oDec As New NorviFen.PhonesXML.Cisco.GenericPhone
+        Dim oPhone As New NorviFen.PhonesXML.Cisco.GenericPhone
         Dim sPageURL As String
-        Dim TotalItems As Integer
+        Dim RoomID As Integer
 
         ' Without serverurl in the session, the prefix is empty and only the request path remains.
         sPageURL = String.Format("{0}{1}", Session("serverurl"), Request.ServerVariables("PATH_INFO"))
@@ -20,16 +20,16 @@ Public Class Rooms
         Response.Charset = "UTF-8"
         Response.Expires = -1
 
-        oDec.IPPhoneImageFile.Prompt = "Select an option"
-        oDec.IPPhoneImageFile.addSoftKey("Update", "SoftKey:Update", 1)
-        oDec.IPPhoneImageFile.addSoftKey("Exit", "SoftKey:Exit", 3)
+        oPhone.IPPhoneImageFile.Prompt = "Select an option"
+        oPhone.IPPhoneImageFile.addSoftKey("Update", "SoftKey:Update", 1)
+        oPhone.IPPhoneImageFile.addSoftKey("Exit", "SoftKey:Exit", 3)
 
-        TotalItems = 0
+        RoomID = 0
 
         ' With a numeric id, the room is fixed and no paging keys are added. A failed TryParse
-        ' leaves TotalItems at 0.
-        If Integer.TryParse(Request.QueryString("id"), TotalItems) Then
-            Me.Response.AddHeader("Refresh", RefreshTime() & "; url=" & sPageURL & "?id=" & TotalItems)
+        ' leaves RoomID at 0.
+        If Integer.TryParse(Request.QueryString("id"), RoomID) Then
+            Me.Response.AddHeader("Refresh", RefreshTime() & "; url=" & sPageURL & "?id=" & RoomID)
         Else
             Dim PageNumber As Integer = 0
             Integer.TryParse(Request.QueryString("page"), PageNumber)
@@ -40,25 +40,25 @@ Public Class Rooms
 
             If items.Count > 0 Then
                 For Each rm As RoomType In items
-                    TotalItems = rm.ID
+                    RoomID = rm.ID
                 Next
             End If
 
             If items.HasPreviousPage Then
-                oDec.IPPhoneImageFile.addSoftKey("Back", String.Format("{0}?page={1}", sPageURL, items.PageIndex - 1), 4)
+                oPhone.IPPhoneImageFile.addSoftKey("Back", String.Format("{0}?page={1}", sPageURL, items.PageIndex - 1), 4)
             End If
 
             If items.HasNextPage Then
-                oDec.IPPhoneImageFile.addSoftKey("Next", String.Format("{0}?page={1}", sPageURL, items.PageIndex + 1), 5)
+                oPhone.IPPhoneImageFile.addSoftKey("Next", String.Format("{0}?page={1}", sPageURL, items.PageIndex + 1), 5)
             End If
             Me.Response.AddHeader("Refresh", RefreshTime() & "; url=" & sPageURL & "?page=" & items.PageIndex)
         End If
 
         ' Replace ignores case. For example, ".../Room.aspx" with ID 7 gives
         ' ".../image.aspx?id=7".
-        oDec.IPPhoneImageFile.URL = Replace(sPageURL, "room.aspx", "image.aspx?id=", , , CompareMethod.Text) & TotalItems
+        oPhone.IPPhoneImageFile.URL = Replace(sPageURL, "room.aspx", "image.aspx?id=", , , CompareMethod.Text) & RoomID
 
-        Response.Write(oDec.getXML)
+        Response.Write(oPhone.getXML)
     End Sub
 
     ''' <summary>
@@ -71,7 +71,8 @@ Public Class Rooms
 
         SecondsLeft = (60 - Date.Now.Minute) * 60
 
-        ' An empty setting means 600 seconds. A non-numeric value throws on the multiplication.
+        ' RoomRefresh is a whole number of minutes, 10 when the setting is missing or not a number,
+        ' so it is never empty here.
         If String.IsNullOrEmpty(WebSettings.RoomRefresh) Then
             RefreshSeconds = 600
         Else
