@@ -21,10 +21,8 @@ Public Class frmMgmtTool
         loadSettingsFlag = True
 
         'verify if the web service is up and running
-        Dim StatusOnly As Boolean = True
-        OnWebStartStop(StatusOnly)
-        Dim searched As Integer
-        Dim defaultIP As String = Nothing
+        OnWebStartStop(True)
+        Dim ipIndex As Integer
         Dim defaultPort As String = Nothing
 
         'get all available ipaddresses
@@ -32,15 +30,14 @@ Public Class frmMgmtTool
         lstIPAddress.Items.AddRange(GetIpV4.ToArray)
 
         'check ip address that is currently set in web configuration
-        searched = lstIPAddress.FindString(oWebSite.SiteIpAddress)
-        If searched = -1 Then
+        ipIndex = lstIPAddress.FindString(oWebSite.SiteIpAddress)
+        If ipIndex = -1 Then
             lstIPAddress.SetItemChecked(0, True)
         Else
-            lstIPAddress.SetItemChecked(searched, True)
+            lstIPAddress.SetItemChecked(ipIndex, True)
         End If
         ' Callers read CheckedItems(0) as the chosen address, so exactly one item must stay
         ' checked.
-        defaultIP = lstIPAddress.CheckedItems(0)
 
         'check port that is currently set in web configuration
         defaultPort = If(oWebSite.SitePort() = -1, 8080, oWebSite.SitePort())
@@ -108,8 +105,7 @@ Public Class frmMgmtTool
             If oLDAP.ValidateADLogin(txtLoginName.Text.Trim(), txtRePassword.Text.Trim()) Then
                 'pass
             Else
-                Dim Result As DialogResult
-                Result = MessageBox.Show("The account information entered is incorrect. Please validate the accounts being used has already been created and enabled.", "Invalid user account or password", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("The account information entered is incorrect. Please validate the accounts being used has already been created and enabled.", "Invalid user account or password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtRePassword.Clear()
                 txtPassword.Clear()
                 txtPassword.Focus()
@@ -271,7 +267,7 @@ Public Class frmMgmtTool
         loadSettingsFlag = True
         Dim oWebService As New WebService
         'build about text information
-        txtAbout.Text = My.Application.Info.ProductName.ToString & " " & My.Application.Info.Version.ToString & vbCrLf & vbCrLf
+        txtAbout.Text = My.Application.Info.ProductName & " " & My.Application.Info.Version.ToString & vbCrLf & vbCrLf
         txtAbout.Text &= "Internet Information Services (IIS) Information" & vbCrLf
         txtAbout.Text &= "Site Name: " & oWebService.SiteName() & vbCrLf
         txtAbout.Text &= "Site Pool: " & oWebService.SitePool & vbCrLf
@@ -493,7 +489,7 @@ Public Class frmMgmtTool
 
 #Region "Form Entry Points"
     Private Sub frmMgmtTool_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = My.Application.Info.ProductName.ToString()
+        Me.Text = My.Application.Info.ProductName
         'create exception event source for logging
         RegisterLogging()
         LoadAllSettings()
@@ -547,9 +543,8 @@ Public Class frmMgmtTool
     End Sub
 
     'web service start stop                    
-    Private Sub btnStopStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
-        Dim StatusOnly As Boolean = False
-        OnWebStartStop(StatusOnly)
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+        OnWebStartStop()
     End Sub
 
     ''' <summary>
@@ -722,16 +717,16 @@ Public Class frmMgmtTool
 
     Private Sub btnRoomCopyLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRoomCopyLink.Click
         If lsvRoom.SelectedItems.Count > 0 Then
-            Dim room, ipAddress, port As String
+            Dim roomUrl, ipAddress, port As String
             Dim oWebService As New WebService
             'get url for selected room id
             ipAddress = lstIPAddress.CheckedItems(0)
             ' Uses the first selected row. The button is only enabled when exactly one row is
             ' selected.
             port = If(oWebService.SitePort() = -1, 8080, oWebService.SitePort())
-            room = String.Format("http://{0}:{1}/room.aspx?id={2}", ipAddress, port, lsvRoom.SelectedItems(0).Text)
+            roomUrl = String.Format("http://{0}:{1}/room.aspx?id={2}", ipAddress, port, lsvRoom.SelectedItems(0).Text)
             MessageBox.Show("Selected link was copied to Windows Clipboard use Ctrl+V to paste.", "Windows Clipboard", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Clipboard.SetDataObject(room, True)
+            Clipboard.SetDataObject(roomUrl, True)
             lsvRoom.Focus()
         End If
     End Sub
@@ -824,8 +819,7 @@ Public Class frmMgmtTool
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
-        Dim StatusOnly As Boolean = False
-        OnWebStartStop(StatusOnly)
+        OnWebStartStop()
     End Sub
 
     Private Sub chkAutoRegister_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoRegister.CheckedChanged
