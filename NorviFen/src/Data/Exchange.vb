@@ -96,10 +96,10 @@ Public Class Exchange
             'Sets the search style for office phones or mobile phones
             m_SearchStyle = CType(Value, String)
 
-            Select Case m_SearchStyle
-                Case "1" ' Mobile
+            Select Case Value
+                Case SearchOption.Mobile
                     SetPhoneAttributes(WebSettings.ExchangeMobileAttribute)
-                Case "0" ' Office
+                Case SearchOption.Office
                     SetPhoneAttributes(WebSettings.ExchangeOfficeAttribute)
             End Select
         End Set
@@ -176,7 +176,7 @@ Public Class Exchange
 
     Public Function GetVoicemailMessages(Optional ByVal MessageID As ItemId = Nothing) As List(Of MessageType)
         Dim tList As New List(Of MessageType)
-        Dim FindIRValue As FindItemsResults(Of Item)
+        Dim tFindResults As FindItemsResults(Of Item)
 
         Dim TempFilter As New List(Of SearchFilter)
         Dim tFilterMessages As SearchFilter
@@ -196,10 +196,10 @@ Public Class Exchange
             tView.OrderBy.Add(ItemSchema.DateTimeReceived, SortDirection.Ascending)
             tView.Traversal = ItemTraversal.Shallow
 
-            FindIRValue = Service.FindItems(tFolderID, tFilterMessages, tView)
+            tFindResults = Service.FindItems(tFolderID, tFilterMessages, tView)
 
             If MessageID Is Nothing Then
-                For Each tItem In FindIRValue.Items
+                For Each tItem In tFindResults.Items
                     Dim oProps As New PropertySet(BasePropertySet.IdOnly)
                     oProps.Add(ItemSchema.Body)
                     oProps.Add(ItemSchema.Attachments)
@@ -214,22 +214,22 @@ Public Class Exchange
                                         CStr(tItem.DateTimeReceived), True))
                 Next
             Else
-                Dim iOProps As New PropertySet(BasePropertySet.IdOnly)
-                Dim myDocument As Item = Item.Bind(Service, MessageID)
-                iOProps.Add(ItemSchema.Body)
+                Dim tProps As New PropertySet(BasePropertySet.IdOnly)
+                Dim tMessage As Item = Item.Bind(Service, MessageID)
+                tProps.Add(ItemSchema.Body)
 
-                iOProps.Add(ItemSchema.Attachments)
+                tProps.Add(ItemSchema.Attachments)
 
-                iOProps.RequestedBodyType = BodyType.Text
+                tProps.RequestedBodyType = BodyType.Text
 
-                myDocument.Load(iOProps)
+                tMessage.Load(tProps)
 
-                Dim tSubject As String = myDocument.Subject
-                Dim tBodyAsText As String = Utilities.StripHtml(myDocument.Body.Text)
+                Dim tSubject As String = tMessage.Subject
+                Dim tBodyAsText As String = Utilities.StripHtml(tMessage.Body.Text)
 
                 tList.Add( _
-                    New MessageType(myDocument.Id, tSubject, tBodyAsText, _
-                                    CStr(myDocument.DateTimeReceived), True))
+                    New MessageType(tMessage.Id, tSubject, tBodyAsText, _
+                                    CStr(tMessage.DateTimeReceived), True))
             End If
         Catch tEx As Exception
             Dim tExceptionLogger As New ExceptionLogger
@@ -258,7 +258,7 @@ Public Class Exchange
 
     Public Sub PlayItemOnPhone(ByVal ItemID As ItemId, ByVal DialString As String)
         Try
-            Dim tPhoneCall As PhoneCall = Service.UnifiedMessaging.PlayOnPhone(ItemID, DialString)
+            Service.UnifiedMessaging.PlayOnPhone(ItemID, DialString)
         Catch tEx As Exception
             Dim tExceptionLogger As New ExceptionLogger
             tExceptionLogger.Log(tEx)
@@ -360,14 +360,12 @@ Public Class Exchange
         Dim tApptList As New AppointmentList
         Dim tFindAppts As FindItemsResults(Of Appointment)
         Dim tFolderID As FolderId
-        Dim tView As ItemView
         Dim tCalView As CalendarView
         Dim i As Integer
 
         Try
             tCalView = New CalendarView(Date.Today.AddDays(-1), Date.Today.AddDays(1), 45)
             tFolderID = New FolderId(WellKnownFolderName.Calendar, oMailBox)
-            tView = New ItemView(45)
             tFindAppts = Service.FindAppointments(tFolderID, tCalView)
             For i = 0 To tFindAppts.Items.Count - 1
                 If TypeOf tFindAppts.Items(i) Is Appointment Then

@@ -225,7 +225,7 @@ Namespace Data
         ''' False.
         ''' </summary>
         Public Function ValidateADLogin(ByVal LoginName As String, ByVal Password As String) As Boolean
-            Dim Found, result As Boolean
+            Dim Found As Boolean
 
             Try
                 Me.Root.Username = LoginName
@@ -234,13 +234,11 @@ Namespace Data
                 Me.Searcher.Filter = "(objectClass=*)"
                 Me.Searcher.SearchScope = System.DirectoryServices.SearchScope.Subtree
                 Try
-                    Dim central As System.DirectoryServices.SearchResult = Me.Searcher.FindOne()
-                    Found = central IsNot Nothing
+                    Found = Me.Searcher.FindOne() IsNot Nothing
                 Catch
                     Found = False
                 End Try
-                result = Found
-                Return result
+                Return Found
             Catch ex As Exception
                 Dim CustomLogger As New ExceptionLogger()
                 CustomLogger.Log(ex)
@@ -258,14 +256,14 @@ Namespace Data
 #Region "Private Methods"
 
         Private Function GetSearcher() As DirectorySearcher
-            Dim ldapDN As String = ""
+            Dim ldapServer As String = ""
             Dim LDAPDomainLookup As DirectorySearcher
             Dim LDAPConfiguration As String
             Dim ConfigurationSearcher As DirectorySearcher
             Dim LDAPConfigurationEntry As DirectoryEntry
             Dim DomainCollection As SearchResultCollection
             Dim DomainResult As Object
-            Dim Root As DirectoryEntry
+            Dim RootDSE As DirectoryEntry
 
             Try
                 If String.IsNullOrEmpty(WebSettings.LDAPServerName) Then
@@ -273,8 +271,8 @@ Namespace Data
                     ' With no server configured, the domain is discovered. rootDSE supplies the
                     ' configuration naming context, and partition entries with a NETBIOSName
                     ' supply the DNS root and the naming context.
-                    Root = New DirectoryEntry("LDAP://rootDSE")
-                    LDAPConfiguration = Root.Properties("configurationNamingContext").Value.ToString
+                    RootDSE = New DirectoryEntry("LDAP://rootDSE")
+                    LDAPConfiguration = RootDSE.Properties("configurationNamingContext").Value.ToString
 
                     LDAPConfigurationEntry = New DirectoryEntry("LDAP://" + LDAPConfiguration)
                     ConfigurationSearcher = New DirectorySearcher(LDAPConfigurationEntry)
@@ -285,15 +283,15 @@ Namespace Data
                     ' Each domain found overwrites the previous one, so in a forest with several
                     ' domains the last result wins.
                     For Each DomainResult In DomainCollection
-                        ldapDN = DomainResult.Properties("dnsroot")(0).ToString()
+                        ldapServer = DomainResult.Properties("dnsroot")(0).ToString()
                         Me.m_ncName = DomainResult.Properties("ncname")(0).ToString()
                     Next
                 Else
-                    ldapDN = WebSettings.LDAPServerName
+                    ldapServer = WebSettings.LDAPServerName
                 End If
 
                 If Not String.IsNullOrEmpty(WebSettings.LDAPBaseDN) Then Me.m_ncName = WebSettings.LDAPBaseDN
-                Me.m_Root = New DirectoryEntry(("LDAP://" + (ldapDN + ("/" + Me.m_ncName))))
+                Me.m_Root = New DirectoryEntry(("LDAP://" + (ldapServer + ("/" + Me.m_ncName))))
                 LDAPDomainLookup = New DirectorySearcher(Me.m_Root)
             Catch ex As Exception
                 Dim CustomLogger As New ExceptionLogger()

@@ -383,11 +383,11 @@ Namespace Data
         ''' </summary>
         Public Shared Property ExchangeIgnoreSelfSignedCert() As Boolean
             Get
-                Dim InvalidCert As Boolean
+                Dim IgnoreCert As Boolean
 
                 ' A missing or unparsable value defaults to True, not False.
-                If Boolean.TryParse(GetKeyValue("Exchange.IgnoreSelfSignedCert"), InvalidCert) Then
-                    Return InvalidCert
+                If Boolean.TryParse(GetKeyValue("Exchange.IgnoreSelfSignedCert"), IgnoreCert) Then
+                    Return IgnoreCert
                 Else
                     Return True
                 End If
@@ -523,7 +523,7 @@ Namespace Data
                 If webConfig.AppSettings.Settings(Key) Is Nothing Then Return String.Empty
 
                 ' Values are trimmed, so spaces around a value in the file never reach callers.
-                Return webConfig.AppSettings.Settings(Key).Value.ToString.Trim()
+                Return webConfig.AppSettings.Settings(Key).Value.Trim()
             Catch
                 ' Read errors are swallowed and read as empty, so the calling getter returns its
                 ' default.
@@ -546,7 +546,7 @@ Namespace Data
                         webConfig.AppSettings.Settings.Add(Key, Value.Trim())
                         webConfig.Save()
                     Else
-                        KeyValue = webConfig.AppSettings.Settings(Key).Value.ToString.Trim()
+                        KeyValue = webConfig.AppSettings.Settings(Key).Value.Trim()
                         ' The file is saved only when the trimmed value differs, so setting an
                         ' unchanged value never rewrites the configuration. Saving web.config
                         ' normally restarts the ASP.NET application. The key is removed and added

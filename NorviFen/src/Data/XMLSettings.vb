@@ -174,7 +174,6 @@ Public Class XmlSettings
     End Function
 
     Private Function FromXML(ByVal [Object] As Object) As Object
-        Dim NewObject As [Object]
         Try
             If Not [Object].[GetType]().IsSerializable Then
                 Throw New XmlException("Value 'Object' must be serializable.")
@@ -188,8 +187,7 @@ Public Class XmlSettings
             End If
             Using ReadObj As New StreamReader(m_FileName)
                 Dim ObjXml As New XmlSerializer([Object].[GetType]())
-                NewObject = DirectCast(ObjXml.Deserialize(ReadObj), [Object])
-                Return NewObject
+                Return ObjXml.Deserialize(ReadObj)
             End Using
         Catch ex As Exception
             Dim ELogger As New ExceptionLogger
@@ -205,15 +203,15 @@ End Class
 <Serializable()> _
 <XmlRoot("NorviFen")> _
 Public Class XmlRoot
-    Private m_lines As New CatagoryType
+    Private m_Settings As New CatagoryType
 
     <XmlElement("Settings")> _
     Public Property Settings() As CatagoryType
         Get
-            Return m_lines
+            Return m_Settings
         End Get
         Set(ByVal value As CatagoryType)
-            m_lines = value
+            m_Settings = value
         End Set
     End Property
 
