@@ -192,7 +192,7 @@ Public Class Exchange
             tFolderID = New FolderId(WellKnownFolderName.Inbox, oMailBox)
 
             tView = New ItemView(MaxPageSize)
-            tView.PropertySet = New PropertySet(BasePropertySet.IdOnly, ItemSchema.[Subject], ItemSchema.DateTimeReceived)
+            tView.PropertySet = New PropertySet(BasePropertySet.IdOnly, ItemSchema.Subject, ItemSchema.DateTimeReceived)
             tView.OrderBy.Add(ItemSchema.DateTimeReceived, SortDirection.Ascending)
             tView.Traversal = ItemTraversal.Shallow
 
@@ -294,7 +294,7 @@ Public Class Exchange
                                   ContainmentMode.Prefixed, ComparisonMode.IgnoreCase))
             End If
 
-            tFilters = New SearchFilter.SearchFilterCollection(LogicalOperator.[Or], TempFilter.ToArray())
+            tFilters = New SearchFilter.SearchFilterCollection(LogicalOperator.Or, TempFilter.ToArray())
             tFolderID = New FolderId(WellKnownFolderName.Contacts, oMailBox)
             tView = New ItemView(MaxPageSize)
             tView.PropertySet = New PropertySet(BasePropertySet.IdOnly, ContactSchema.GivenName, _

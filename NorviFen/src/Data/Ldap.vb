@@ -291,7 +291,7 @@ Namespace Data
                 End If
 
                 If Not String.IsNullOrEmpty(WebSettings.LDAPBaseDN) Then Me.m_ncName = WebSettings.LDAPBaseDN
-                Me.m_Root = New DirectoryEntry(("LDAP://" + (ldapServer + ("/" + Me.m_ncName))))
+                Me.m_Root = New DirectoryEntry("LDAP://" + ldapServer + "/" + Me.m_ncName)
                 LDAPDomainLookup = New DirectorySearcher(Me.m_Root)
             Catch ex As Exception
                 Dim CustomLogger As New ExceptionLogger()

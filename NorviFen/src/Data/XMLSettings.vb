@@ -52,7 +52,7 @@ Public Class XmlSettings
             Dim max As Integer = m_XmlData.Settings.Rooms.Count + 1
             For i = 1 To max
 
-                Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = i))
+                Dim Room As RoomType = m_XmlData.Settings.Rooms.Find(Function(cnd) cnd.ID = i)
                 If Room Is Nothing Then
                     m_XmlData.Settings.Rooms.Add(New RoomType(i, Mailbox.Trim()))
                     Return 1
@@ -63,7 +63,7 @@ Public Class XmlSettings
     End Function
 
     Public Function GetRoomMailBox(ByVal ID As Integer) As String
-        Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = ID))
+        Dim Room As RoomType = m_XmlData.Settings.Rooms.Find(Function(cnd) cnd.ID = ID)
         If Room IsNot Nothing Then
             Return Room.MailBox
         Else
@@ -73,7 +73,7 @@ Public Class XmlSettings
 
     Public Function RemoveRoom(ByVal ID As Integer) As Integer
         SyncLock m_Lock
-            Dim Room As RoomType = m_XmlData.Settings.Rooms.Find((Function(cnd) cnd.ID = ID))
+            Dim Room As RoomType = m_XmlData.Settings.Rooms.Find(Function(cnd) cnd.ID = ID)
             If Room IsNot Nothing Then
                 m_XmlData.Settings.Rooms.Remove(Room)
                 Return 1
@@ -103,7 +103,7 @@ Public Class XmlSettings
     End Sub
 
     Public Function GetDeviceMailBox(ByVal Name As String) As String
-        Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name.Trim().ToUpper())))
+        Dim Device As DeviceType = m_XmlData.Settings.Devices.Find(Function(d) d.Name = Name.Trim().ToUpper())
         If Device IsNot Nothing Then
             Return Device.MailBox
         Else
@@ -113,7 +113,7 @@ Public Class XmlSettings
 
     Public Function RemoveDevice(ByVal Name As String) As Integer
         SyncLock m_Lock
-            Dim Device As DeviceType = m_XmlData.Settings.Devices.Find((Function(d) (d.Name = Name.Trim().ToUpper())))
+            Dim Device As DeviceType = m_XmlData.Settings.Devices.Find(Function(d) d.Name = Name.Trim().ToUpper())
             If Device IsNot Nothing Then
                 m_XmlData.Settings.Devices.Remove(Device)
                 Return 1
@@ -154,14 +154,14 @@ Public Class XmlSettings
     End Sub
 
     Private Function ToXML(ByVal [Object] As Object) As Boolean
-        If Not [Object].[GetType]().IsSerializable Then
+        If Not [Object].GetType().IsSerializable Then
             Throw New XmlException("Value 'Object' must be serializable.")
         End If
 
         Try
 
             Using WriterObj As New StreamWriter(m_FileName)
-                Dim ObjXml As New XmlSerializer([Object].[GetType]())
+                Dim ObjXml As New XmlSerializer([Object].GetType())
                 ObjXml.Serialize(WriterObj, [Object])
             End Using
             Return True
@@ -175,18 +175,18 @@ Public Class XmlSettings
 
     Private Function FromXML(ByVal [Object] As Object) As Object
         Try
-            If Not [Object].[GetType]().IsSerializable Then
+            If Not [Object].GetType().IsSerializable Then
                 Throw New XmlException("Value 'Object' must be serializable.")
             End If
 
             If Not My.Computer.FileSystem.FileExists(m_FileName) Then
                 Using WriterObj As New StreamWriter(m_FileName)
-                    Dim ObjXml As New XmlSerializer([Object].[GetType]())
+                    Dim ObjXml As New XmlSerializer([Object].GetType())
                     ObjXml.Serialize(WriterObj, [Object])
                 End Using
             End If
             Using ReadObj As New StreamReader(m_FileName)
-                Dim ObjXml As New XmlSerializer([Object].[GetType]())
+                Dim ObjXml As New XmlSerializer([Object].GetType())
                 Return ObjXml.Deserialize(ReadObj)
             End Using
         Catch ex As Exception

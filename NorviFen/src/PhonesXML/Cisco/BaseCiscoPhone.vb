@@ -19,7 +19,7 @@ Namespace PhonesXML.Cisco
         ''' Serializer is Nothing until a screen property has been read, so getXML must not be
         ''' called before then.
         ''' </summary>
-        Protected Component As Object = New [Object]()
+        Protected Component As Object = New Object()
 
         Dim m_ipphonemenu As CiscoIPPhoneMenuType = Nothing
         Dim m_ipphoneimage As CiscoIPPhoneImageType = Nothing
@@ -191,7 +191,7 @@ Namespace PhonesXML.Cisco
             End If
         End Function
 
-        Private Function UTF8ByteArrayToString(ByVal bytes As [Byte]()) As String
+        Private Function UTF8ByteArrayToString(ByVal bytes As Byte()) As String
             Dim encoding As New UTF8Encoding()
             Return encoding.GetString(bytes)
         End Function
