@@ -68,7 +68,7 @@ Public Class Directory
                     oPhone.IPPhoneInput.URL = String.Format("{0}?action={1}&mobile={2}", sPageURL, "list", sMobile)
 
                 Case "list"
-                    Dim Listings As List(Of ListingType) = New List(Of ListingType)
+                    Dim listListings As List(Of ListingType) = New List(Of ListingType)
                     Dim pageIndex As Integer = -1
                     Int32.TryParse(Request.QueryString("page"), pageIndex)
 
@@ -84,13 +84,13 @@ Public Class Directory
 
                     If Session("pagedlist") Is Nothing Then
                         listing.MailBox = Session("mailbox")
-                        Listings = listing.GetListings()
-                        Session("pagedlist") = Listings
+                        listListings = listing.GetListings()
+                        Session("pagedlist") = listListings
                     Else
-                        Listings = DirectCast(Session("pagedlist"), List(Of ListingType))
+                        listListings = DirectCast(Session("pagedlist"), List(Of ListingType))
                     End If
 
-                    Dim PagedDirectory As PagedList.PagedList(Of ListingType) = Listings.ToPagedList(pageIndex, SEARCH_PAGE_SIZE)
+                    Dim PagedDirectory As PagedList.PagedList(Of ListingType) = listListings.ToPagedList(pageIndex, SEARCH_PAGE_SIZE)
                     Dim PageInfo As String = String.Format("Page {0} of {1}", PagedDirectory.PageNumber, PagedDirectory.PageCount)
 
 
