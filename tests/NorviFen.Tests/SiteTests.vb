@@ -36,7 +36,7 @@ Public Class SiteTests
         Return Messages.ToArray()
     End Function
 
-#Region "W1 Phone registration"
+#Region "Phone registration"
 
     <Fact>
     Public Sub UnknownPhoneWithAutoRegisterGetsItsMailboxFromTheDirectory()
@@ -72,7 +72,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W2 Event logging"
+#Region "Event logging"
 
     <Fact>
     Public Sub SessionsAndRequestsAreLogged()
@@ -99,7 +99,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W3 Critical error screen"
+#Region "Critical error screen"
 
     <Fact>
     Public Sub PageErrorAnswersWithTheCriticalErrorScreenAndIsLogged()
@@ -114,7 +114,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W4 Directory search"
+#Region "Directory search"
 
     <Fact>
     Public Sub DirectoryListsContactsAndEnabledUsersByFirstName()
@@ -147,7 +147,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W5 Visual voicemail"
+#Region "Visual voicemail"
 
     <Fact>
     Public Sub VoicemailListsPreviewsPlaysAndDeletes()
@@ -196,7 +196,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W6 Room screen, W7 Room image"
+#Region "Room screen and image"
 
     <Fact>
     Public Sub RoomScreenPagesThroughTheRoomsAndLinksTheirImages()
@@ -243,7 +243,7 @@ Public Class SiteTests
 
 #End Region
 
-#Region "W8 Services menu, W9 Default page"
+#Region "Services menu, Default page"
 
     <Fact>
     Public Sub ServicesMenuListsTheConfiguredEntries()

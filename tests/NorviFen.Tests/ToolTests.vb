@@ -72,7 +72,7 @@ Public Class ToolTests
         End Try
     End Sub
 
-#Region "M1 Web Service tab"
+#Region "Web Service tab"
 
     <Fact>
     Public Sub ApplyCreatesTheSiteAfterAskingAndStartStopSwitchIt()
@@ -133,7 +133,7 @@ Public Class ToolTests
 
 #End Region
 
-#Region "M2 Settings tab, M7 Apply"
+#Region "Settings tab, Apply"
 
     <Fact>
     Public Sub SettingsApplyRewritesTheValuesInWebConfig()
@@ -173,7 +173,7 @@ Public Class ToolTests
 
 #End Region
 
-#Region "M3 Rooms tab, M4 Phones tab"
+#Region "Rooms tab, Phones tab"
 
     <Fact>
     Public Sub RoomsAreAddedCheckedRemovedAndSaved()
@@ -234,7 +234,7 @@ Public Class ToolTests
 
 #End Region
 
-#Region "M5 Cisco tab, M6 About tab"
+#Region "Cisco tab, About tab"
 
     <Fact>
     Public Sub CiscoTabGivesTheServiceLinksForTheChosenAddressAndPort()
@@ -275,7 +275,7 @@ Public Class ToolTests
 
 #End Region
 
-#Region "M8 Event Viewer"
+#Region "Event Viewer"
 
     <Fact>
     Public Sub OpenEventViewerStartsTheHostsEventViewer()
