@@ -169,8 +169,8 @@ Namespace PhonesXML.Cisco
         End Function
 
         ''' <summary>
-        ''' includeDeclaration False drops the XML declaration entirely. True gives the same output as getXML(),
-        ''' with a utf-8 declaration.
+        ''' includeDeclaration False drops the XML declaration entirely. True gives the same output
+        ''' as getXML(), with a utf-8 declaration.
         ''' </summary>
         Public Function getXML(ByVal includeDeclaration As Boolean) As String
             If includeDeclaration = False Then
