@@ -667,9 +667,10 @@ Public Class frmMgmtTool
         If Utilities.IsValidEmail(txtRoomMB.Text) Then
             ' Takes the first i from 1 to Count+1 for which FindItemWithText finds no item
             ' with exactly that text. For example, with IDs 1, 2 and 4 the new ID is 3, and with IDs
-            ' 2 to 10 it is 1. Exit For ensures only one room is added per click.
+            ' 2 to 10 it is 1; an empty list, which FindItemWithText can't search from index 0,
+            ' gets 1. Exit For ensures only one room is added per click.
             For i As Integer = 1 To lsvRoom.Items.Count + 1
-                If lsvRoom.FindItemWithText(i.ToString(), False, 0, False) Is Nothing Then
+                If lsvRoom.Items.Count = 0 OrElse lsvRoom.FindItemWithText(i.ToString(), False, 0, False) Is Nothing Then
                     oXmlData.SetRoom(txtRoomMB.Text)
                     Dim item As New ListViewItem
                     item.Text = i.ToString()

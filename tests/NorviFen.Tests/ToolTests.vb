@@ -214,6 +214,21 @@ Public Class ToolTests
     End Sub
 
     <Fact>
+    Public Sub RoomAddOnAnEmptyListTakesIdOneThenTwo()
+        Site.Register({})
+        KeepingSiteFiles(Sub()
+                             Using Tool As frmMgmtTool = OpenTool()
+                                 Tool.tabMain.SelectedIndex = 2
+                                 For Each Mailbox As String In {"quiet@example.com", "room2@example.com"}
+                                     Tool.txtRoomMB.Text = Mailbox
+                                     Tool.btnRoomAdd.PerformClick()
+                                 Next
+                                 Assert.Equal({"1", "2"}, Tool.lsvRoom.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                             End Using
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PhonesAreAddedAndAutoRegisterSaved()
         Site.Register({})
         KeepingSiteFiles(Sub()
